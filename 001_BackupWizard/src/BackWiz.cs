@@ -1554,6 +1554,7 @@ namespace BackupWizard
                     break;
                 case 2:
                     this.MainP.BringToFront();
+                    this.NextBtn.Text = "下一步(&N) >";
                     if (this.c1.Checked == consts)
                     {
                         this.step2a.BringToFront();
@@ -1734,7 +1735,7 @@ namespace BackupWizard
                 string str2;
                 string str3;
                 string zStr1;
-                FullStr = new string(' ', 3);
+                FullStr = new string('\0', 3);
                 str2 = "KeyTree";
                 str1 = "KeyCount";
                 str3 = "";
