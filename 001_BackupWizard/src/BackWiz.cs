@@ -70,22 +70,28 @@ namespace BackupWizard
         private int FileIndex1;
         private int nowstep;
 
+        // The input strings go by value: Mono reads a VBByRefStr back as many UTF-8 bytes as it had
+        // characters, which cuts Chinese text and throws; only the returned buffer is VBByRefStr.
         [System.Runtime.InteropServices.DllImport("kernel32", EntryPoint = "GetPrivateProfileStringA", SetLastError = true,
             CharSet = System.Runtime.InteropServices.CharSet.Ansi, ExactSpelling = true)]
-        private static extern int GetPrivateProfileString([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)]
-            ref string lpApplicationName, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)]
-            ref string lpKeyName, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)]
-            ref string lpDefault, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)]
-            ref string lpReturnedString, int nSize, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)]
-            ref string lpFileName);
+        private static extern int GetPrivateProfileStringA(string lpApplicationName, string lpKeyName, string lpDefault,
+            [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)]
+            ref string lpReturnedString, int nSize, string lpFileName);
+
+        private static int GetPrivateProfileString(ref string lpApplicationName, ref string lpKeyName, ref string lpDefault,
+            ref string lpReturnedString, int nSize, ref string lpFileName)
+        {
+            return GetPrivateProfileStringA(lpApplicationName, lpKeyName, lpDefault, ref lpReturnedString, nSize, lpFileName);
+        }
 
         [System.Runtime.InteropServices.DllImport("kernel32", EntryPoint = "WritePrivateProfileStringA", SetLastError = true,
             CharSet = System.Runtime.InteropServices.CharSet.Ansi, ExactSpelling = true)]
-        private static extern int WritePrivateProfileString([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)]
-            ref string lpApplicationName, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)]
-            ref string lpKeyName, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)]
-            ref string lpString, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)]
-            ref string lpFileName);
+        private static extern int WritePrivateProfileStringA(string lpApplicationName, string lpKeyName, string lpString, string lpFileName);
+
+        private static int WritePrivateProfileString(ref string lpApplicationName, ref string lpKeyName, ref string lpString, ref string lpFileName)
+        {
+            return WritePrivateProfileStringA(lpApplicationName, lpKeyName, lpString, lpFileName);
+        }
 
         internal virtual RadioButton d1
         {

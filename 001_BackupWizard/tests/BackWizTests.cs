@@ -82,7 +82,7 @@ public class BackWizTests
     [Fact]
     public void BackUpSavesTheListToTheChosenFile()
     {
-        Ui.WriteList(List, "a", "b");
+        Ui.WriteList(List, "甲", "乙");
         System.IO.File.Delete(Sml);
         var w = ToSummary(true, Sml);
         Assert.Empty(Ui.Answer("OK", w.NextBtn.PerformClick));
@@ -92,21 +92,21 @@ public class BackWizTests
     [Fact]
     public void RestoreReplacingMakesTheFileTheList()
     {
-        Ui.WriteList(List, "a", "b");
-        Ui.WriteList(Sml, "c");
+        Ui.WriteList(List, "甲", "乙");
+        Ui.WriteList(Sml, "丙");
         var w = ToSummary(false, Sml, replace: true);
         Assert.Empty(Ui.Answer("OK", w.NextBtn.PerformClick));
-        Assert.Equal(new[] { "c|/bin/c|-c|正常" }, Ui.ReadList(List));
+        Assert.Equal(new[] { "丙|/bin/丙|-丙|正常" }, Ui.ReadList(List));
     }
 
     [Fact]
     public void RestoreAddingAppendsTheFileToTheList()
     {
-        Ui.WriteList(List, "a", "b");
-        Ui.WriteList(Sml, "c");
+        Ui.WriteList(List, "甲", "乙");
+        Ui.WriteList(Sml, "丙");
         var w = ToSummary(false, Sml, replace: false);
         Assert.Empty(Ui.Answer("OK", w.NextBtn.PerformClick));
-        Assert.Equal(new[] { "a", "b", "c" }, Ui.ReadList(List).Select(e => e.Split('|')[0]));
+        Assert.Equal(new[] { "甲", "乙", "丙" }, Ui.ReadList(List).Select(e => e.Split('|')[0]));
     }
 
     [Fact]
@@ -117,7 +117,7 @@ public class BackWizTests
         w.SaveList.FileName = Sml;
         Ui.Answer("Save", w.browse1.PerformClick);
         Assert.Equal(Sml, w.patha.Text);
-        Ui.WriteList(Sml, "c");
+        Ui.WriteList(Sml, "丙");
         w.FileChoice.FileName = Sml;
         Ui.Answer("Open", w.browse2.PerformClick);
         Assert.Equal(Sml, w.pathb.Text);
