@@ -1741,14 +1741,14 @@ namespace BackupWizard
                 string str2;
                 string str3;
                 string zStr1;
-                FullStr = new string('\0', 3);
+                FullStr = new string(' ', 3);
                 str2 = "KeyTree";
                 str1 = "KeyCount";
                 str3 = "";
                 int consts1 = 100;
                 zStr1 = PathList + ((char)0);
                 GetPrivateProfileString(ref str2, ref str1, ref str3, ref FullStr, consts1, ref zStr1);
-                int consts2 = Conversions.ToInteger(FullStr);
+                int consts2 = Conversions.ToInteger(FullStr.Trim());
                 for (i = 0; i <= consts2; i = checked(i + 1))
                 {
                     ListViewItem Item;
