@@ -423,8 +423,14 @@ namespace AddWizard
             }
         }
         private System.ComponentModel.IContainer components;
+        // The input strings go by value: Mono reads a VBByRefStr back as many UTF-8 bytes as it had
+        // characters, which cuts Chinese text and throws; only the returned buffer is VBByRefStr.
         [System.Runtime.InteropServices.DllImport("kernel32", EntryPoint = "GetPrivateProfileStringA", ExactSpelling = true, CharSet = System.Runtime.InteropServices.CharSet.Ansi, SetLastError = true)]
-        private static extern int GetPrivateProfileString([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpApplicationName, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpKeyName, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpDefault, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpReturnedString, int nSize, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpFileName);
+        private static extern int GetPrivateProfileStringA(string lpApplicationName, string lpKeyName, string lpDefault, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpReturnedString, int nSize, string lpFileName);
+        private static int GetPrivateProfileString(ref string lpApplicationName, ref string lpKeyName, ref string lpDefault, ref string lpReturnedString, int nSize, ref string lpFileName)
+        {
+            return GetPrivateProfileStringA(lpApplicationName, lpKeyName, lpDefault, ref lpReturnedString, nSize, lpFileName);
+        }
         private int nowstep;
         [STAThread]
         public static void Main()
@@ -1007,7 +1013,7 @@ namespace AddWizard
                 //取得读取子KEY的列表数目
 
                 int i, counti;
-                for (counti = 0, i = Convert.ToInt32(Cmax); counti <= i; counti++) {
+                for (counti = 0, i = Convert.ToInt32(Cmax.Trim()); counti <= i; counti++) {
 
                     var loop1 = new System.Windows.Forms.ListViewItem();
                     var Name = new string(' ', 100);
@@ -1050,7 +1056,11 @@ namespace AddWizard
             }
         }
         [System.Runtime.InteropServices.DllImport("kernel32", EntryPoint = "WritePrivateProfileStringA", ExactSpelling = true, CharSet = System.Runtime.InteropServices.CharSet.Ansi, SetLastError = true)]
-        private static extern int WritePrivateProfileString([System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpApplicationName, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpKeyName, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpString, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpFileName);
+        private static extern int WritePrivateProfileStringA(string lpApplicationName, string lpKeyName, string lpString, string lpFileName);
+        private static int WritePrivateProfileString(ref string lpApplicationName, ref string lpKeyName, ref string lpString, ref string lpFileName)
+        {
+            return WritePrivateProfileStringA(lpApplicationName, lpKeyName, lpString, lpFileName);
+        }
         private void WriteList(string WriteTo)
         {
             try {
