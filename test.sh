@@ -6,7 +6,7 @@ dotnet build SmartRun2003.slnx -nologo -v q || exit 1
 log=$(mktemp)
 status=0
 for exe in */tests/bin/*.Tests.exe; do
-  (cd "$(dirname "$exe")" && MONO_IOMAP=all MONO_REGISTRY_PATH="$PWD/registry" xvfb-run -a mono "$(basename "$exe")") 2>&1 | tee -a "$log"
+  (cd "$(dirname "$exe")" && MONO_IOMAP=all MONO_REGISTRY_PATH="$PWD/registry" timeout 900 xvfb-run -a mono --debug "$(basename "$exe")") 2>&1 | tee -a "$log"
   [ "${PIPESTATUS[0]}" = 0 ] || status=1
 done
 sed 's/\x1b\[[0-9;]*m//g' "$log" | grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*, Not Run: [0-9]*' |

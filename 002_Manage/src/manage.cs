@@ -571,10 +571,19 @@ namespace Manage
 
 		#region  选项存取部分。。。 
 
+		//输入的字符串按值传递：Mono 按原字符数读回 VBByRefStr 的 UTF-8 字节，会截断中文并出错；只有返回缓冲区用 VBByRefStr
 		[DllImport("kernel32", EntryPoint = "GetPrivateProfileStringA", ExactSpelling = true, CharSet = CharSet.Ansi, SetLastError = true)]
-		private static extern int GetPrivateProfileString([MarshalAs(UnmanagedType.VBByRefStr)]ref string lpApplicationName, [MarshalAs(UnmanagedType.VBByRefStr)]ref string lpKeyName, [MarshalAs(UnmanagedType.VBByRefStr)]ref string lpDefault, [MarshalAs(UnmanagedType.VBByRefStr)]ref string lpReturnedString, int nSize, [MarshalAs(UnmanagedType.VBByRefStr)]ref string lpFileName);
+		private static extern int GetPrivateProfileStringA(string lpApplicationName, string lpKeyName, string lpDefault, [MarshalAs(UnmanagedType.VBByRefStr)]ref string lpReturnedString, int nSize, string lpFileName);
+		private static int GetPrivateProfileString(ref string lpApplicationName, ref string lpKeyName, ref string lpDefault, ref string lpReturnedString, int nSize, ref string lpFileName)
+		{
+			return GetPrivateProfileStringA(lpApplicationName, lpKeyName, lpDefault, ref lpReturnedString, nSize, lpFileName);
+		}
 		[DllImport("kernel32", EntryPoint = "WritePrivateProfileStringA", ExactSpelling = true, CharSet = CharSet.Ansi, SetLastError = true)]
-		private static extern int WritePrivateProfileString([MarshalAs(UnmanagedType.VBByRefStr)]ref string lpApplicationName, [MarshalAs(UnmanagedType.VBByRefStr)]ref string lpKeyName, [MarshalAs(UnmanagedType.VBByRefStr)]ref string lpString, [MarshalAs(UnmanagedType.VBByRefStr)]ref string lpFileName);
+		private static extern int WritePrivateProfileStringA(string lpApplicationName, string lpKeyName, string lpString, string lpFileName);
+		private static int WritePrivateProfileString(ref string lpApplicationName, ref string lpKeyName, ref string lpString, ref string lpFileName)
+		{
+			return WritePrivateProfileStringA(lpApplicationName, lpKeyName, lpString, lpFileName);
+		}
 		#endregion
 
 		#region  图片操作部分。。。 
@@ -764,6 +773,7 @@ namespace Manage
 				if ((string.CompareOrdinal(keyvalue, Application.StartupPath + "\\SmartRun 2003.exe") == 0))
 				{
 					runcheck.Checked = true;
+					break;
 				}
 				else
 				{
@@ -903,7 +913,7 @@ namespace Manage
 				keylength = 100;
 				KeyIniPath = string.Concat(settingpath, ""); //添加到结尾
 				GetPrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref opvalue, keylength, ref KeyIniPath);
-				opbar.Value = Convert.ToInt32(opvalue);
+				opbar.Value = Convert.ToInt32(opvalue.Trim());
 			}
 			catch (Exception ex)
 			{
@@ -953,7 +963,7 @@ namespace Manage
 				//初始计数值
 				int numx = 0;
 				//从0到总数循环写入列表
-				for (int num = numx; num <= Convert.ToInt32(pl); num++)
+				for (int num = numx; num <= Convert.ToInt32(pl.Trim()); num++)
 				{
 					toAdd = new ListViewItem();
 					keyname = new string(' ', 100);
@@ -1223,7 +1233,7 @@ namespace Manage
 				}
 
 				//写入各项设置
-				if ((op1check.Checked == true))
+				if ((op2check.Checked == true))
 				{
 					keyname1 = "SmartRun 2003";
 					keyname2 = "TransparentInMain";
@@ -1246,7 +1256,7 @@ namespace Manage
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 				}
 				//写入各项设置
-				if ((op2check.Checked == true))
+				if ((op1check.Checked == true))
 				{
 					keyname1 = "SmartRun 2003";
 					keyname2 = "TransparentInTask";
