@@ -331,7 +331,6 @@ namespace BackupWizard
             //
             // BackWiz
             //
-            this.AutoScaleBaseSize = new System.Drawing.Size(6, 14);
             this.ClientSize = new System.Drawing.Size(480, 340);
             this.Controls.Add(this.welcome);
             this.Controls.Add(this.MainP);

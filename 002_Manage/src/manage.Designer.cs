@@ -389,7 +389,6 @@ namespace Manage
 			//
 			// manage
 			//
-			this.AutoScaleBaseSize = new System.Drawing.Size(6, 14);
 			this.ClientSize = new System.Drawing.Size(560, 420);
 			this.Controls.Add(this.Panel4);
 			this.Controls.Add(this.Panel5);

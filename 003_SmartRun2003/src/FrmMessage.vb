@@ -62,7 +62,7 @@ Public Class FrmMessage
         GetPrivateProfileString("SmartRun 2003", "Opacity", "", iftranstring, 100, sysFile & Chr(0))
         If iftran.Trim = "1" + Chr(0) Then
             ' Opacity is stored as a percentage, so 80 gives 0.8.
-            Me.Opacity = CInt(iftranstring) / 100
+            Me.Opacity = Val(iftranstring) / 100
         End If
         ' The value read is this notice's stack slot; the file gets one more so the next notice
         ' stacks above.

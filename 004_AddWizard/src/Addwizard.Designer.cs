@@ -342,7 +342,6 @@ namespace AddWizard
             //
             // Addwizard
             //
-            this.AutoScaleBaseSize = new System.Drawing.Size(6, 14);
             this.ClientSize = new System.Drawing.Size(480, 340);
             this.Controls.Add(this.welcome);
             this.Controls.Add(this.MainP);
