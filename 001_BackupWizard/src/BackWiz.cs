@@ -70,8 +70,7 @@ namespace BackupWizard
         private int FileIndex1;
         private int nowstep;
 
-        // The input strings go by value: Mono reads a VBByRefStr back as many UTF-8 bytes as it had
-        // characters, which cuts Chinese text and throws; only the returned buffer is VBByRefStr.
+        //输入的字符串按值传递：Mono 按原字符数读回 VBByRefStr 的 UTF-8 字节，会截断中文并出错；只有返回缓冲区用 VBByRefStr
         [System.Runtime.InteropServices.DllImport("kernel32", EntryPoint = "GetPrivateProfileStringA", SetLastError = true,
             CharSet = System.Runtime.InteropServices.CharSet.Ansi, ExactSpelling = true)]
         private static extern int GetPrivateProfileStringA(string lpApplicationName, string lpKeyName, string lpDefault,

@@ -423,8 +423,7 @@ namespace AddWizard
             }
         }
         private System.ComponentModel.IContainer components;
-        // The input strings go by value: Mono reads a VBByRefStr back as many UTF-8 bytes as it had
-        // characters, which cuts Chinese text and throws; only the returned buffer is VBByRefStr.
+        //输入的字符串按值传递：Mono 按原字符数读回 VBByRefStr 的 UTF-8 字节，会截断中文并出错；只有返回缓冲区用 VBByRefStr
         [System.Runtime.InteropServices.DllImport("kernel32", EntryPoint = "GetPrivateProfileStringA", ExactSpelling = true, CharSet = System.Runtime.InteropServices.CharSet.Ansi, SetLastError = true)]
         private static extern int GetPrivateProfileStringA(string lpApplicationName, string lpKeyName, string lpDefault, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VBByRefStr)] ref string lpReturnedString, int nSize, string lpFileName);
         private static int GetPrivateProfileString(ref string lpApplicationName, ref string lpKeyName, ref string lpDefault, ref string lpReturnedString, int nSize, ref string lpFileName)
