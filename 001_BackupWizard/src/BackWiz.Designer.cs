@@ -15,7 +15,6 @@ namespace BackupWizard
             this.PictureBox1 = new System.Windows.Forms.PictureBox();
             this.Label1 = new System.Windows.Forms.Label();
             this.Label2 = new System.Windows.Forms.Label();
-            this.Label3 = new System.Windows.Forms.Label();
             this.pfinish = new System.Windows.Forms.Panel();
             this.PictureBox4 = new System.Windows.Forms.PictureBox();
             this.Label14 = new System.Windows.Forms.Label();
@@ -23,8 +22,6 @@ namespace BackupWizard
             this.ReArgs = new System.Windows.Forms.Label();
             this.Label16 = new System.Windows.Forms.Label();
             this.RePath = new System.Windows.Forms.Label();
-            this.Label17 = new System.Windows.Forms.Label();
-            this.Label18 = new System.Windows.Forms.Label();
             this.MainP = new System.Windows.Forms.Panel();
             this.Panel3 = new System.Windows.Forms.Panel();
             this.PictureBox2 = new System.Windows.Forms.PictureBox();
@@ -41,8 +38,6 @@ namespace BackupWizard
             this.Label6 = new System.Windows.Forms.Label();
             this.patha = new System.Windows.Forms.TextBox();
             this.browse1 = new System.Windows.Forms.Button();
-            this.Label7 = new System.Windows.Forms.Label();
-            this.Label8 = new System.Windows.Forms.Label();
             this.step2b = new System.Windows.Forms.Panel();
             this.Label9 = new System.Windows.Forms.Label();
             this.Label10 = new System.Windows.Forms.Label();
@@ -51,11 +46,8 @@ namespace BackupWizard
             this.step3 = new System.Windows.Forms.Panel();
             this.PictureBox3 = new System.Windows.Forms.PictureBox();
             this.Label11 = new System.Windows.Forms.Label();
-            this.Label12 = new System.Windows.Forms.Label();
             this.d1 = new System.Windows.Forms.RadioButton();
-            this.Label13 = new System.Windows.Forms.Label();
             this.d2 = new System.Windows.Forms.RadioButton();
-            this.Label22 = new System.Windows.Forms.Label();
             this.FileList = new System.Windows.Forms.ListView();
             this.FileName = new System.Windows.Forms.ColumnHeader();
             this.FilePath = new System.Windows.Forms.ColumnHeader();
@@ -96,7 +88,6 @@ namespace BackupWizard
             this.pstart.BackColor = System.Drawing.Color.White;
             this.pstart.Controls.Add(this.Label1);
             this.pstart.Controls.Add(this.Label2);
-            this.pstart.Controls.Add(this.Label3);
             this.pstart.Controls.Add(this.PictureBox1);
             this.pstart.Dock = System.Windows.Forms.DockStyle.Fill;
             this.pstart.Name = "pstart";
@@ -112,17 +103,12 @@ namespace BackupWizard
             this.Label2.Name = "Label2";
             this.Label2.Size = new System.Drawing.Size(290, 40);
             this.Label2.Text = "备份当前的程序列表，或从一个选定的.sml 文件还原程序标识。";
-            this.Label3.Location = new System.Drawing.Point(176, 260);
-            this.Label3.Name = "Label3";
-            this.Label3.Size = new System.Drawing.Size(290, 20);
             this.pfinish.BackColor = System.Drawing.Color.White;
             this.pfinish.Controls.Add(this.Label14);
             this.pfinish.Controls.Add(this.Label15);
             this.pfinish.Controls.Add(this.ReArgs);
             this.pfinish.Controls.Add(this.Label16);
             this.pfinish.Controls.Add(this.RePath);
-            this.pfinish.Controls.Add(this.Label17);
-            this.pfinish.Controls.Add(this.Label18);
             this.pfinish.Controls.Add(this.PictureBox4);
             this.pfinish.Dock = System.Windows.Forms.DockStyle.Fill;
             this.pfinish.Name = "pfinish";
@@ -148,12 +134,6 @@ namespace BackupWizard
             this.RePath.Location = new System.Drawing.Point(230, 120);
             this.RePath.Name = "RePath";
             this.RePath.Size = new System.Drawing.Size(236, 20);
-            this.Label17.Location = new System.Drawing.Point(176, 240);
-            this.Label17.Name = "Label17";
-            this.Label17.Size = new System.Drawing.Size(290, 20);
-            this.Label18.Location = new System.Drawing.Point(176, 260);
-            this.Label18.Name = "Label18";
-            this.Label18.Size = new System.Drawing.Size(290, 20);
             //
             // MainP: Panel3 为标题（tips1 / tips2a / tips2b / tips3），其下为各步
             //
@@ -224,8 +204,6 @@ namespace BackupWizard
             this.step2a.Controls.Add(this.Label6);
             this.step2a.Controls.Add(this.patha);
             this.step2a.Controls.Add(this.browse1);
-            this.step2a.Controls.Add(this.Label7);
-            this.step2a.Controls.Add(this.Label8);
             this.step2a.Dock = System.Windows.Forms.DockStyle.Fill;
             this.step2a.Name = "step2a";
             this.Label5.Location = new System.Drawing.Point(40, 24);
@@ -243,12 +221,6 @@ namespace BackupWizard
             this.browse1.Name = "browse1";
             this.browse1.Size = new System.Drawing.Size(72, 24);
             this.browse1.Text = "浏览...";
-            this.Label7.Location = new System.Drawing.Point(40, 96);
-            this.Label7.Name = "Label7";
-            this.Label7.Size = new System.Drawing.Size(400, 20);
-            this.Label8.Location = new System.Drawing.Point(40, 120);
-            this.Label8.Name = "Label8";
-            this.Label8.Size = new System.Drawing.Size(400, 20);
             //
             // step2b: 从 pathb 还原
             //
@@ -277,11 +249,8 @@ namespace BackupWizard
             // step3: d1 替换 / d2 添加
             //
             this.step3.Controls.Add(this.Label11);
-            this.step3.Controls.Add(this.Label12);
             this.step3.Controls.Add(this.d1);
-            this.step3.Controls.Add(this.Label13);
             this.step3.Controls.Add(this.d2);
-            this.step3.Controls.Add(this.Label22);
             this.step3.Controls.Add(this.PictureBox3);
             this.step3.Dock = System.Windows.Forms.DockStyle.Fill;
             this.step3.Name = "step3";
@@ -289,25 +258,16 @@ namespace BackupWizard
             this.Label11.Name = "Label11";
             this.Label11.Size = new System.Drawing.Size(400, 20);
             this.Label11.Text = "方式：";
-            this.Label12.Location = new System.Drawing.Point(40, 56);
-            this.Label12.Name = "Label12";
-            this.Label12.Size = new System.Drawing.Size(16, 24);
             this.d1.Checked = true;
             this.d1.Location = new System.Drawing.Point(56, 56);
             this.d1.Name = "d1";
             this.d1.Size = new System.Drawing.Size(380, 24);
             this.d1.TabStop = true;
             this.d1.Text = "替换当前的程序列表";
-            this.Label13.Location = new System.Drawing.Point(40, 88);
-            this.Label13.Name = "Label13";
-            this.Label13.Size = new System.Drawing.Size(16, 24);
             this.d2.Location = new System.Drawing.Point(56, 88);
             this.d2.Name = "d2";
             this.d2.Size = new System.Drawing.Size(380, 24);
             this.d2.Text = "添加到当前的程序列表";
-            this.Label22.Location = new System.Drawing.Point(40, 130);
-            this.Label22.Name = "Label22";
-            this.Label22.Size = new System.Drawing.Size(400, 20);
             this.PictureBox3.Location = new System.Drawing.Point(400, 180);
             this.PictureBox3.Name = "PictureBox3";
             this.PictureBox3.Size = new System.Drawing.Size(48, 48);

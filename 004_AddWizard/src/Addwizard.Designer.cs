@@ -15,8 +15,6 @@ namespace AddWizard
             this.pstart = new System.Windows.Forms.Panel();
             this.PictureBox1 = new System.Windows.Forms.PictureBox();
             this.Label1 = new System.Windows.Forms.Label();
-            this.Label2 = new System.Windows.Forms.Label();
-            this.Label3 = new System.Windows.Forms.Label();
             this.pfinish = new System.Windows.Forms.Panel();
             this.PictureBox4 = new System.Windows.Forms.PictureBox();
             this.Label17 = new System.Windows.Forms.Label();
@@ -27,9 +25,6 @@ namespace AddWizard
             this.reargs = new System.Windows.Forms.Label();
             this.Label16 = new System.Windows.Forms.Label();
             this.refunc = new System.Windows.Forms.Label();
-            this.Label18 = new System.Windows.Forms.Label();
-            this.Label19 = new System.Windows.Forms.Label();
-            this.Label20 = new System.Windows.Forms.Label();
             this.MainP = new System.Windows.Forms.Panel();
             this.Panel1 = new System.Windows.Forms.Panel();
             this.PictureBox2 = new System.Windows.Forms.PictureBox();
@@ -41,24 +36,18 @@ namespace AddWizard
             this.Label4 = new System.Windows.Forms.Label();
             this.path = new System.Windows.Forms.TextBox();
             this.browse2 = new System.Windows.Forms.Button();
-            this.Label5 = new System.Windows.Forms.Label();
             this.step2 = new System.Windows.Forms.Panel();
             this.Label6 = new System.Windows.Forms.Label();
             this.args = new System.Windows.Forms.TextBox();
-            this.Label7 = new System.Windows.Forms.Label();
             this.step3 = new System.Windows.Forms.Panel();
             this.Label8 = new System.Windows.Forms.Label();
             this.c1 = new System.Windows.Forms.RadioButton();
             this.c2 = new System.Windows.Forms.RadioButton();
             this.c3 = new System.Windows.Forms.RadioButton();
             this.c4 = new System.Windows.Forms.RadioButton();
-            this.Label9 = new System.Windows.Forms.Label();
             this.step4 = new System.Windows.Forms.Panel();
             this.Label10 = new System.Windows.Forms.Label();
             this.NameIt = new System.Windows.Forms.TextBox();
-            this.Label11 = new System.Windows.Forms.Label();
-            this.Label12 = new System.Windows.Forms.Label();
-            this.Label13 = new System.Windows.Forms.Label();
             this.PictureBox3 = new System.Windows.Forms.PictureBox();
             this.FileList = new System.Windows.Forms.ListView();
             this.FileName = new System.Windows.Forms.ColumnHeader();
@@ -98,8 +87,6 @@ namespace AddWizard
             this.welcome.Name = "welcome";
             this.pstart.BackColor = System.Drawing.Color.White;
             this.pstart.Controls.Add(this.Label1);
-            this.pstart.Controls.Add(this.Label2);
-            this.pstart.Controls.Add(this.Label3);
             this.pstart.Controls.Add(this.PictureBox1);
             this.pstart.Dock = System.Windows.Forms.DockStyle.Fill;
             this.pstart.Name = "pstart";
@@ -111,16 +98,9 @@ namespace AddWizard
             this.Label1.Name = "Label1";
             this.Label1.Size = new System.Drawing.Size(290, 24);
             this.Label1.Text = "添加新标识向导";
-            this.Label2.Location = new System.Drawing.Point(176, 60);
-            this.Label2.Name = "Label2";
-            this.Label2.Size = new System.Drawing.Size(290, 40);
-            this.Label3.Location = new System.Drawing.Point(176, 260);
-            this.Label3.Name = "Label3";
-            this.Label3.Size = new System.Drawing.Size(290, 20);
             this.pfinish.BackColor = System.Drawing.Color.White;
             this.pfinish.Controls.Add(this.Label17);
             this.pfinish.Controls.Add(this.GroupBox1);
-            this.pfinish.Controls.Add(this.Label18);
             this.pfinish.Controls.Add(this.PictureBox4);
             this.pfinish.Dock = System.Windows.Forms.DockStyle.Fill;
             this.pfinish.Name = "pfinish";
@@ -132,9 +112,6 @@ namespace AddWizard
             this.Label17.Name = "Label17";
             this.Label17.Size = new System.Drawing.Size(290, 24);
             this.Label17.Text = "添加新标识向导";
-            this.Label18.Location = new System.Drawing.Point(176, 260);
-            this.Label18.Name = "Label18";
-            this.Label18.Size = new System.Drawing.Size(290, 20);
             //
             // GroupBox1: 名称为标题，路径、命令行、窗口状态
             //
@@ -144,8 +121,6 @@ namespace AddWizard
             this.GroupBox1.Controls.Add(this.reargs);
             this.GroupBox1.Controls.Add(this.Label16);
             this.GroupBox1.Controls.Add(this.refunc);
-            this.GroupBox1.Controls.Add(this.Label19);
-            this.GroupBox1.Controls.Add(this.Label20);
             this.GroupBox1.Location = new System.Drawing.Point(176, 60);
             this.GroupBox1.Name = "GroupBox1";
             this.GroupBox1.Size = new System.Drawing.Size(290, 130);
@@ -170,12 +145,6 @@ namespace AddWizard
             this.refunc.Location = new System.Drawing.Point(80, 84);
             this.refunc.Name = "refunc";
             this.refunc.Size = new System.Drawing.Size(200, 20);
-            this.Label19.Location = new System.Drawing.Point(10, 106);
-            this.Label19.Name = "Label19";
-            this.Label19.Size = new System.Drawing.Size(70, 20);
-            this.Label20.Location = new System.Drawing.Point(80, 106);
-            this.Label20.Name = "Label20";
-            this.Label20.Size = new System.Drawing.Size(200, 20);
             //
             // MainP: Panel1 为标题（tips1..tips4），其下为各步
             //
@@ -223,7 +192,6 @@ namespace AddWizard
             this.step1.Controls.Add(this.Label4);
             this.step1.Controls.Add(this.path);
             this.step1.Controls.Add(this.browse2);
-            this.step1.Controls.Add(this.Label5);
             this.step1.Dock = System.Windows.Forms.DockStyle.Fill;
             this.step1.Name = "step1";
             this.Label4.Location = new System.Drawing.Point(40, 60);
@@ -237,15 +205,11 @@ namespace AddWizard
             this.browse2.Name = "browse2";
             this.browse2.Size = new System.Drawing.Size(72, 24);
             this.browse2.Text = "浏览...";
-            this.Label5.Location = new System.Drawing.Point(40, 96);
-            this.Label5.Name = "Label5";
-            this.Label5.Size = new System.Drawing.Size(400, 20);
             //
             // step2: args
             //
             this.step2.Controls.Add(this.Label6);
             this.step2.Controls.Add(this.args);
-            this.step2.Controls.Add(this.Label7);
             this.step2.Dock = System.Windows.Forms.DockStyle.Fill;
             this.step2.Name = "step2";
             this.Label6.Location = new System.Drawing.Point(40, 60);
@@ -255,9 +219,6 @@ namespace AddWizard
             this.args.Location = new System.Drawing.Point(100, 58);
             this.args.Name = "args";
             this.args.Size = new System.Drawing.Size(340, 21);
-            this.Label7.Location = new System.Drawing.Point(40, 96);
-            this.Label7.Name = "Label7";
-            this.Label7.Size = new System.Drawing.Size(400, 20);
             //
             // step3: c1 最大化 / c2 最小化 / c3 正常 / c4 隐藏
             //
@@ -266,7 +227,6 @@ namespace AddWizard
             this.step3.Controls.Add(this.c2);
             this.step3.Controls.Add(this.c3);
             this.step3.Controls.Add(this.c4);
-            this.step3.Controls.Add(this.Label9);
             this.step3.Dock = System.Windows.Forms.DockStyle.Fill;
             this.step3.Name = "step3";
             this.Label8.Location = new System.Drawing.Point(40, 24);
@@ -291,17 +251,11 @@ namespace AddWizard
             this.c4.Name = "c4";
             this.c4.Size = new System.Drawing.Size(200, 24);
             this.c4.Text = "隐藏";
-            this.Label9.Location = new System.Drawing.Point(40, 170);
-            this.Label9.Name = "Label9";
-            this.Label9.Size = new System.Drawing.Size(400, 20);
             //
             // step4: NameIt
             //
             this.step4.Controls.Add(this.Label10);
             this.step4.Controls.Add(this.NameIt);
-            this.step4.Controls.Add(this.Label11);
-            this.step4.Controls.Add(this.Label12);
-            this.step4.Controls.Add(this.Label13);
             this.step4.Controls.Add(this.PictureBox3);
             this.step4.Dock = System.Windows.Forms.DockStyle.Fill;
             this.step4.Name = "step4";
@@ -312,15 +266,6 @@ namespace AddWizard
             this.NameIt.Location = new System.Drawing.Point(100, 58);
             this.NameIt.Name = "NameIt";
             this.NameIt.Size = new System.Drawing.Size(340, 21);
-            this.Label11.Location = new System.Drawing.Point(40, 96);
-            this.Label11.Name = "Label11";
-            this.Label11.Size = new System.Drawing.Size(400, 20);
-            this.Label12.Location = new System.Drawing.Point(40, 120);
-            this.Label12.Name = "Label12";
-            this.Label12.Size = new System.Drawing.Size(400, 20);
-            this.Label13.Location = new System.Drawing.Point(40, 144);
-            this.Label13.Name = "Label13";
-            this.Label13.Size = new System.Drawing.Size(400, 20);
             this.PictureBox3.Location = new System.Drawing.Point(400, 180);
             this.PictureBox3.Name = "PictureBox3";
             this.PictureBox3.Size = new System.Drawing.Size(48, 48);
