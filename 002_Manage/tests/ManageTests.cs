@@ -37,15 +37,11 @@ public class ManageTests
         w.FileList.FocusedItem = w.FileList.Items[index];
     }
 
-    static bool Running(string exe) => Directory.GetDirectories("/proc").Where(d => File.Exists(d + "/cmdline"))
-        .Any(d => { try { return File.ReadAllText(d + "/cmdline").Contains(exe); } catch (IOException) { return false; } });
-
-    static void Kill(string exe)
-    {
-        foreach (var d in Directory.GetDirectories("/proc").Where(d => File.Exists(d + "/cmdline")))
-            try { if (File.ReadAllText(d + "/cmdline").Contains(exe)) System.Diagnostics.Process.GetProcessById(int.Parse(Path.GetFileName(d))).Kill(); }
-            catch (Exception) { }
-    }
+    // The processes whose command line names exe.
+    static System.Collections.Generic.IEnumerable<System.Diagnostics.Process> Started(string exe) =>
+        Directory.GetDirectories("/proc").Where(d => int.TryParse(Path.GetFileName(d), out _))
+            .Where(d => { try { return File.ReadAllText(d + "/cmdline").Contains(exe); } catch (IOException) { return false; } })
+            .Select(d => System.Diagnostics.Process.GetProcessById(int.Parse(Path.GetFileName(d))));
 
     [Fact]
     public void StartShowsOptionsRunKeyListAndWelcome()
@@ -193,9 +189,10 @@ public class ManageTests
         foreach (var (button, exe) in new[] { (w.way1, "AddWizard.exe"), (w.bakbutton, "BackupWizard.exe") })
         {
             Assert.Empty(Ui.Answer("OK", button.PerformClick));
-            for (int i = 0; i < 50 && !Running(exe); i++) Thread.Sleep(100);
-            Assert.True(Running(exe));
-            Kill(exe);
+            for (int i = 0; i < 50 && !Started(exe).Any(); i++) Thread.Sleep(100);
+            var started = Started(exe).ToList();
+            Assert.NotEmpty(started);
+            foreach (var process in started) process.Kill();
         }
         File.Move(Ui.StartupFile("AddWizard.exe"), Ui.StartupFile("AddWizard.exe.off"));
         try
