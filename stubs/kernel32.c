@@ -89,7 +89,10 @@ int GetPrivateProfileStringA(const char *section, const char *key, const char *d
     text = load(path);
     if (text && find(text, section, key, &pos, &len, value, sizeof value)) found = value;
     n = (int)strlen(found);
-    if (n > size - 1) n = size - 1;
+    if (n > size - 1) {
+        n = size - 1; /* a value longer than the buffer is cut at a whole UTF-8 character */
+        while (n > 0 && ((unsigned char)found[n] & 0xC0) == 0x80) n--;
+    }
     memcpy(ret, found, n);
     ret[n] = 0;
     free(text);
