@@ -37,10 +37,14 @@ public class ManageTests
         w.FileList.FocusedItem = w.FileList.Items[index];
     }
 
-    // The processes whose command line names exe.
+    // The test's own child processes whose command line names exe.
     static System.Collections.Generic.IEnumerable<System.Diagnostics.Process> Started(string exe) =>
         Directory.GetDirectories("/proc").Where(d => int.TryParse(Path.GetFileName(d), out _))
-            .Where(d => { try { return File.ReadAllText(d + "/cmdline").Contains(exe); } catch (IOException) { return false; } })
+            .Where(d =>
+            {
+                try { return File.ReadAllText(d + "/cmdline").Contains(exe) && File.ReadAllLines(d + "/status").Contains("PPid:\t" + System.Diagnostics.Process.GetCurrentProcess().Id); }
+                catch (IOException) { return false; }
+            })
             .Select(d => System.Diagnostics.Process.GetProcessById(int.Parse(Path.GetFileName(d))));
 
     [Fact]
