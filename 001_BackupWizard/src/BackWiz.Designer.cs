@@ -14,7 +14,6 @@ namespace BackupWizard
             this.pstart = new System.Windows.Forms.Panel();
             this.PictureBox1 = new System.Windows.Forms.PictureBox();
             this.Label1 = new System.Windows.Forms.Label();
-            this.Label2 = new System.Windows.Forms.Label();
             this.pfinish = new System.Windows.Forms.Panel();
             this.PictureBox4 = new System.Windows.Forms.PictureBox();
             this.Label14 = new System.Windows.Forms.Label();
@@ -34,18 +33,15 @@ namespace BackupWizard
             this.c1 = new System.Windows.Forms.RadioButton();
             this.c2 = new System.Windows.Forms.RadioButton();
             this.step2a = new System.Windows.Forms.Panel();
-            this.Label5 = new System.Windows.Forms.Label();
             this.Label6 = new System.Windows.Forms.Label();
             this.patha = new System.Windows.Forms.TextBox();
             this.browse1 = new System.Windows.Forms.Button();
             this.step2b = new System.Windows.Forms.Panel();
-            this.Label9 = new System.Windows.Forms.Label();
             this.Label10 = new System.Windows.Forms.Label();
             this.pathb = new System.Windows.Forms.TextBox();
             this.browse2 = new System.Windows.Forms.Button();
             this.step3 = new System.Windows.Forms.Panel();
             this.PictureBox3 = new System.Windows.Forms.PictureBox();
-            this.Label11 = new System.Windows.Forms.Label();
             this.d1 = new System.Windows.Forms.RadioButton();
             this.d2 = new System.Windows.Forms.RadioButton();
             this.FileList = new System.Windows.Forms.ListView();
@@ -87,7 +83,6 @@ namespace BackupWizard
             this.welcome.Name = "welcome";
             this.pstart.BackColor = System.Drawing.Color.White;
             this.pstart.Controls.Add(this.Label1);
-            this.pstart.Controls.Add(this.Label2);
             this.pstart.Controls.Add(this.PictureBox1);
             this.pstart.Dock = System.Windows.Forms.DockStyle.Fill;
             this.pstart.Name = "pstart";
@@ -99,10 +94,6 @@ namespace BackupWizard
             this.Label1.Name = "Label1";
             this.Label1.Size = new System.Drawing.Size(290, 24);
             this.Label1.Text = "备份/还原向导";
-            this.Label2.Location = new System.Drawing.Point(176, 60);
-            this.Label2.Name = "Label2";
-            this.Label2.Size = new System.Drawing.Size(290, 40);
-            this.Label2.Text = "备份当前的程序列表，或从一个选定的.sml 文件还原程序标识。";
             this.pfinish.BackColor = System.Drawing.Color.White;
             this.pfinish.Controls.Add(this.Label14);
             this.pfinish.Controls.Add(this.Label15);
@@ -200,16 +191,11 @@ namespace BackupWizard
             //
             // step2a: 备份到 patha
             //
-            this.step2a.Controls.Add(this.Label5);
             this.step2a.Controls.Add(this.Label6);
             this.step2a.Controls.Add(this.patha);
             this.step2a.Controls.Add(this.browse1);
             this.step2a.Dock = System.Windows.Forms.DockStyle.Fill;
             this.step2a.Name = "step2a";
-            this.Label5.Location = new System.Drawing.Point(40, 24);
-            this.Label5.Name = "Label5";
-            this.Label5.Size = new System.Drawing.Size(400, 20);
-            this.Label5.Text = "备份当前的程序列表";
             this.Label6.Location = new System.Drawing.Point(40, 60);
             this.Label6.Name = "Label6";
             this.Label6.Size = new System.Drawing.Size(60, 20);
@@ -224,16 +210,11 @@ namespace BackupWizard
             //
             // step2b: 从 pathb 还原
             //
-            this.step2b.Controls.Add(this.Label9);
             this.step2b.Controls.Add(this.Label10);
             this.step2b.Controls.Add(this.pathb);
             this.step2b.Controls.Add(this.browse2);
             this.step2b.Dock = System.Windows.Forms.DockStyle.Fill;
             this.step2b.Name = "step2b";
-            this.Label9.Location = new System.Drawing.Point(40, 24);
-            this.Label9.Name = "Label9";
-            this.Label9.Size = new System.Drawing.Size(400, 20);
-            this.Label9.Text = "从一个选定的.sml 文件还原程序标识";
             this.Label10.Location = new System.Drawing.Point(40, 60);
             this.Label10.Name = "Label10";
             this.Label10.Size = new System.Drawing.Size(60, 20);
@@ -248,16 +229,11 @@ namespace BackupWizard
             //
             // step3: d1 替换 / d2 添加
             //
-            this.step3.Controls.Add(this.Label11);
             this.step3.Controls.Add(this.d1);
             this.step3.Controls.Add(this.d2);
             this.step3.Controls.Add(this.PictureBox3);
             this.step3.Dock = System.Windows.Forms.DockStyle.Fill;
             this.step3.Name = "step3";
-            this.Label11.Location = new System.Drawing.Point(40, 24);
-            this.Label11.Name = "Label11";
-            this.Label11.Size = new System.Drawing.Size(400, 20);
-            this.Label11.Text = "方式：";
             this.d1.Checked = true;
             this.d1.Location = new System.Drawing.Point(56, 56);
             this.d1.Name = "d1";

@@ -70,7 +70,6 @@ namespace Manage
 			this.IconList2 = new System.Windows.Forms.ImageList(this.components);
 			this.save = new System.Windows.Forms.Button();
 			this.Button1 = new System.Windows.Forms.Button();
-			this.LabelImage = new System.Windows.Forms.ImageList(this.components);
 			this.FileChoice = new System.Windows.Forms.OpenFileDialog();
 			((System.ComponentModel.ISupportInitialize)(this.opbar)).BeginInit();
 			this.SuspendLayout();
@@ -384,7 +383,6 @@ namespace Manage
 			this.Button1.Name = "Button1";
 			this.Button1.Size = new System.Drawing.Size(80, 24);
 			this.Button1.Text = "返回";
-			this.LabelImage.ImageSize = new System.Drawing.Size(16, 16);
 			this.FileChoice.Filter = "程序 (*.exe)|*.exe|所有文件 (*.*)|*.*";
 			//
 			// manage

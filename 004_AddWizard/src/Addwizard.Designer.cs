@@ -40,7 +40,6 @@ namespace AddWizard
             this.Label6 = new System.Windows.Forms.Label();
             this.args = new System.Windows.Forms.TextBox();
             this.step3 = new System.Windows.Forms.Panel();
-            this.Label8 = new System.Windows.Forms.Label();
             this.c1 = new System.Windows.Forms.RadioButton();
             this.c2 = new System.Windows.Forms.RadioButton();
             this.c3 = new System.Windows.Forms.RadioButton();
@@ -222,17 +221,12 @@ namespace AddWizard
             //
             // step3: c1 最大化 / c2 最小化 / c3 正常 / c4 隐藏
             //
-            this.step3.Controls.Add(this.Label8);
             this.step3.Controls.Add(this.c1);
             this.step3.Controls.Add(this.c2);
             this.step3.Controls.Add(this.c3);
             this.step3.Controls.Add(this.c4);
             this.step3.Dock = System.Windows.Forms.DockStyle.Fill;
             this.step3.Name = "step3";
-            this.Label8.Location = new System.Drawing.Point(40, 24);
-            this.Label8.Name = "Label8";
-            this.Label8.Size = new System.Drawing.Size(400, 20);
-            this.Label8.Text = "窗口状态：";
             this.c1.Location = new System.Drawing.Point(56, 50);
             this.c1.Name = "c1";
             this.c1.Size = new System.Drawing.Size(200, 24);
