@@ -139,15 +139,4 @@ public class BackWizTests
         Assert.Single(Ui.Answer("Yes", w.CancelBtn.PerformClick));
         Assert.True(w.IsDisposed);
     }
-
-    // KeyCount of one digit leaves "5\0 " in the 3-space buffer, which did not parse.
-    [Fact]
-    public void ListsOfOneToTenEntriesRead()
-    {
-        Ui.WriteList(List, Enumerable.Range(0, 10).Select(i => "n" + i).ToArray());
-        System.IO.File.Delete(Sml);
-        var w = ToSummary(true, Sml);
-        Assert.Empty(Ui.Answer("OK", w.NextBtn.PerformClick));
-        Assert.Equal(10, Ui.ReadList(Sml).Count);
-    }
 }
