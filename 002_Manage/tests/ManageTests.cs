@@ -37,14 +37,13 @@ public class ManageTests
         w.FileList.FocusedItem = w.FileList.Items[index];
     }
 
+    // The line of /proc/N/status that marks a child of this test's process.
+    static readonly string OwnChild = "PPid:\t" + System.Diagnostics.Process.GetCurrentProcess().Id;
+
     // The test's own child processes whose command line names exe.
     static System.Collections.Generic.IEnumerable<System.Diagnostics.Process> Started(string exe) =>
         Directory.GetDirectories("/proc").Where(d => int.TryParse(Path.GetFileName(d), out _))
-            .Where(d =>
-            {
-                try { return File.ReadAllText(d + "/cmdline").Contains(exe) && File.ReadAllLines(d + "/status").Contains("PPid:\t" + System.Diagnostics.Process.GetCurrentProcess().Id); }
-                catch (IOException) { return false; }
-            })
+            .Where(d => { try { return File.ReadAllText(d + "/cmdline").Contains(exe) && File.ReadAllLines(d + "/status").Contains(OwnChild); } catch (IOException) { return false; } })
             .Select(d => System.Diagnostics.Process.GetProcessById(int.Parse(Path.GetFileName(d))));
 
     [Fact]
