@@ -547,11 +547,11 @@ namespace Manage
 
 			//找到相应子键
 			smartadd = Registry.LocalMachine;
-			software = smartadd.OpenSubKey("SOFTWARE", true);
-			microsofts = software.OpenSubKey("Microsoft", true);
-			winds = microsofts.OpenSubKey("Windows", true);
-			curf = winds.OpenSubKey("CurrentVersion", true);
-			runf = curf.OpenSubKey("Run", true);
+			software = smartadd.OpenSubKey("SOFTWARE");
+			microsofts = software.OpenSubKey("Microsoft");
+			winds = microsofts.OpenSubKey("Windows");
+			curf = winds.OpenSubKey("CurrentVersion");
+			runf = curf.OpenSubKey("Run");
 			//索引清0
 			FileIndex = -1;
 
@@ -565,6 +565,14 @@ namespace Manage
 			if (disposing && components != null)
 			{
 				components.Dispose();
+			}
+			if (disposing)
+			{
+				runf.Close();
+				curf.Close();
+				winds.Close();
+				microsofts.Close();
+				software.Close();
 			}
 			base.Dispose(disposing);
 		}
@@ -1098,7 +1106,9 @@ namespace Manage
 			{
 				try
 				{
-					runf.SetValue("SmartRun", Application.StartupPath + "\\SmartRun 2003.exe");
+					//只在写入时以可写方式打开，普通用户也能打开本窗口
+					using (RegistryKey run = curf.OpenSubKey("Run", true))
+						run.SetValue("SmartRun", Application.StartupPath + "\\SmartRun 2003.exe");
 				}
 				catch (Exception ex)
 				{
@@ -1108,7 +1118,8 @@ namespace Manage
 			{
 				try
 				{
-					runf.DeleteValue("SmartRun");
+					using (RegistryKey run = curf.OpenSubKey("Run", true))
+						run.DeleteValue("SmartRun");
 				}
 				catch (Exception ex)
 				{
