@@ -590,7 +590,10 @@ namespace Manage
 		private static extern int WritePrivateProfileStringA(string lpApplicationName, string lpKeyName, string lpString, string lpFileName);
 		private static int WritePrivateProfileString(ref string lpApplicationName, ref string lpKeyName, ref string lpString, ref string lpFileName)
 		{
-			return WritePrivateProfileStringA(lpApplicationName, lpKeyName, lpString, lpFileName);
+			//写入失败时返回0，抛出异常交给调用处的出错处理
+			if (WritePrivateProfileStringA(lpApplicationName, lpKeyName, lpString, lpFileName) == 0)
+				throw new IOException(lpFileName);
+			return 1;
 		}
 		#endregion
 
@@ -1023,7 +1026,7 @@ namespace Manage
 			}
 			catch (Exception ex)
 			{
-				MessageBox.Show("SmartRun在试图写入应用程序列表时出现了错误。请确定您有读写文件的权利，并保证目标磁盘上有足够的剩余空间。", "错误", MessageBoxButtons.OK, MessageBoxIcon.Error);
+				MessageBox.Show("SmartRun在试图打开应用程序列表时出现了错误，您的列表文件可能已经被损坏。如果您有备份，请使用导入、导出向导恢复您的程序列表。", "错误", MessageBoxButtons.OK, MessageBoxIcon.Error);
 			}
 
 			ChangeIcon();
@@ -1292,6 +1295,8 @@ namespace Manage
 			}
 			catch (Exception ex)
 			{
+				MessageBox.Show("SmartRun在试图写入设置文件时出现了错误。请确定您有读写文件的权利，并保证目标磁盘上有足够的剩余空间。", "错误", MessageBoxButtons.OK, MessageBoxIcon.Error);
+				return;
 			}
 			//改写列表选项
 			WriteList(Application.StartupPath + "\\UserDate\\FileList.srl");
@@ -1408,7 +1413,7 @@ namespace Manage
 			}
 			catch (Exception ex)
 			{
-				MessageBox.Show("SmartRun在试图打开应用程序列表时出现了错误，您的列表文件可能已经被损坏。如果您有备份，请使用导入、导出向导恢复您的程序列表。", "错误", MessageBoxButtons.OK, MessageBoxIcon.Error);
+				MessageBox.Show("SmartRun在试图写入应用程序列表时出现了错误。请确定您有读写文件的权利，并保证目标磁盘上有足够的剩余空间。", "错误", MessageBoxButtons.OK, MessageBoxIcon.Error);
 			}
 		}
 		#endregion
