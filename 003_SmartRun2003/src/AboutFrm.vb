@@ -26,9 +26,13 @@ Public Class AboutFrm
 #End Region
 
     Private Sub AboutFrm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Both labels read the key opened in the constructor, so it must stay open until Load.
+        ' Both labels read the key opened in the constructor, so it stays open until Load and is closed there.
         Me.pername.Text = Me.curf.GetValue("RegisteredOwner")
         Me.percom.Text = Me.curf.GetValue("RegisteredOrganization")
+        Me.curf.Close()
+        Me.winds.Close()
+        Me.microsofts.Close()
+        Me.software.Close()
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click

@@ -8,7 +8,7 @@ Public Class FrmMessage
 #Region " Windows 窗体设计器生成的代码 "
 
     Public Declare Function PlaySound Lib "winmm.dll" Alias "PlaySoundA" (ByVal ByVallpszName As String, _
-        ByVal ByValhModule As Long, ByVal ByValdwFlags As Long) As Long
+        ByVal ByValhModule As Integer, ByVal ByValdwFlags As Integer) As Integer
 
     Private Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
 
@@ -128,9 +128,12 @@ Public Class FrmMessage
 
     Private Sub FrmMessage_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Try
+            ' Writes the file's current value less one, never below 0, so that the counter stays the
+            ' number of notices still shown.
+            FileOpen(1, Application.StartupPath & "\Settings\MessageSet.set", OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
+            Input(1, FormCount)
+            FileClose(1)
             FileOpen(1, Application.StartupPath & "\Settings\MessageSet.set", OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
-            ' Writes this notice's own read value less one, not the file's current value, and
-            ' never below 0.
             If CDbl(FormCount) > 0 Then
                 Write(1, CDbl(FormCount) - 1)
             Else
@@ -138,7 +141,9 @@ Public Class FrmMessage
             End If
             FileClose(1)
         Catch
-            Write(1, 0)
+            ' Only an opened file gets the 0 and is closed; FreeFile gives 1 while it is not open.
+            If FreeFile() <> 1 Then Write(1, 0)
+            FileClose(1)
         End Try
 
     End Sub
