@@ -1740,7 +1740,7 @@ namespace BackupWizard
                 string str2;
                 string str3;
                 string zStr1;
-                FullStr = new string(' ', 3);
+                FullStr = new string(' ', 100);
                 str2 = "KeyTree";
                 str1 = "KeyCount";
                 str3 = "";

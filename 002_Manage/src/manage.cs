@@ -944,7 +944,7 @@ namespace Manage
 				}
 
 				//pl指示有几项，从for到next控制读取项到列表
-				string pl = new string(' ', 3);
+				string pl = new string(' ', 100);
 				//目前应写入的索引
 				int mm;
 				//写进去的目标
@@ -965,7 +965,8 @@ namespace Manage
 				//预设参数
 				string keyname1 = "KeyTree";
 				string keyname2 = "KeyCount";
-				string keyvalue1 = "";
+				//还没有列表时按空列表（-1）读
+				string keyvalue1 = "-1";
 				keyname = new string(' ', 100);
 				int keylength = 100;
 				KeyIniPath = string.Concat(PathList, ""); //添加到结尾

@@ -210,7 +210,7 @@ public class ManageTests
         w.Close();
     }
 
-    // KeyCount of one digit leaves "1\0 " in the 3-space buffer, which did not parse.
+    // KeyCount of one digit leaves "1\0" and spaces in the buffer, which did not parse untrimmed.
     [Fact]
     public void ListOfTwoLoads()
     {

@@ -865,7 +865,10 @@ namespace AddWizard
                 System.Windows.Forms.MessageBox.Show("添加向导不能完成，请检查您的各项设置的完整性。", "错误", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Warning);
             }
             else {
-                this.ReadList(true, System.Windows.Forms.Application.StartupPath + "\\UserDate\\FileList.srl");
+                //列表读不出时不写入，以免列表只剩新的一项
+                if (!this.ReadList(true, System.Windows.Forms.Application.StartupPath + "\\UserDate\\FileList.srl")) {
+                    return;
+                }
                 System.Windows.Forms.ListViewItem item = new System.Windows.Forms.ListViewItem(this.NameIt.Text.Trim());
                 item.SubItems.Add(this.repath.Text);
                 item.SubItems.Add(this.reargs.Text);
@@ -993,7 +996,7 @@ namespace AddWizard
                     break;
             }
         }
-        private void ReadList(bool ClearALL, string PathList)
+        private bool ReadList(bool ClearALL, string PathList)
         {
             const bool True = true;
 
@@ -1002,11 +1005,12 @@ namespace AddWizard
                     this.FileList.Items.Clear();
                 }
                 string Cmax;
-                Cmax = new string(' ', 3);
+                Cmax = new string(' ', 100);
 
                 string section = "KeyTree";
                 string key = "KeyCount";
-                string defaultValue = "";
+                //还没有列表时按空列表（-1）读
+                string defaultValue = "-1";
                 string file = PathList + "";
                 GetPrivateProfileString(ref section, ref key, ref defaultValue, ref Cmax, 100, ref file);
                 //取得读取子KEY的列表数目
@@ -1047,11 +1051,13 @@ namespace AddWizard
                     loop1.SubItems.Add(WindowState.Trim());
                     this.FileList.Items.Add(loop1);
                 }
+                return true;
             }
             catch (System.Exception exc) {
                 ProjectData.SetProjectError(exc);
                 System.Windows.Forms.MessageBox.Show("SmartRun在试图打开应用程序列表时出现了错误，您的列表文件可能已经被损坏。如果您有备份，请使用导入、导出向导恢复您的程序列表。", "错误", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error);
                 ProjectData.ClearProjectError();
+                return false;
             }
         }
         [System.Runtime.InteropServices.DllImport("kernel32", EntryPoint = "WritePrivateProfileStringA", ExactSpelling = true, CharSet = System.Runtime.InteropServices.CharSet.Ansi, SetLastError = true)]

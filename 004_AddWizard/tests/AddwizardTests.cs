@@ -1,3 +1,4 @@
+using System.IO;
 using System.Linq;
 using AddWizard;
 using Xunit;
@@ -68,9 +69,9 @@ public class AddwizardTests
     }
 
     [Fact]
-    public void FinishAppendsTheEntryToElevenAndExits()
+    public void FinishAppendsTheEntryToAThousandAndOneAndExits()
     {
-        var names = Enumerable.Range(0, 11).Select(i => "程序" + i).ToArray();
+        var names = Enumerable.Range(0, 1001).Select(i => "程序" + i).ToArray();
         Ui.WriteList(List, names);
         var before = Ui.ReadList(List);
         var w = ToSummary("/usr/bin/bc", "计算器");
@@ -103,14 +104,25 @@ public class AddwizardTests
         Assert.True(w.IsDisposed);
     }
 
-    // KeyCount of one digit leaves "1\0 " in the 3-space buffer, which did not parse: the read
-    // error box, then a list of the new entry alone.
+    // KeyCount of one digit leaves "1\0" and spaces in the buffer, which did not parse untrimmed. A
+    // list that cannot be read is left as it is, and a missing one is started with the new entry.
     [Fact]
-    public void FinishKeepsTwoEntries()
+    public void FinishKeepsTwoEntriesStartsAMissingListAndLeavesADamagedOne()
     {
         Ui.WriteList(List, "甲", "乙");
         var w = ToSummary("/usr/bin/bc", "计算器");
         Assert.Empty(Ui.Answer("OK", w.NextBtn.PerformClick));
         Assert.Equal(new[] { "甲", "乙", "计算器" }, Ui.ReadList(List).Select(e => e.Split('|')[0]));
+        File.Delete(List);
+        w = ToSummary("/usr/bin/bc", "计算器");
+        Assert.Empty(Ui.Answer("OK", w.NextBtn.PerformClick));
+        Assert.Equal(new[] { "计算器|/usr/bin/bc|(无)|正常" }, Ui.ReadList(List));
+        File.WriteAllText(List, File.ReadAllText(List).Replace("KeyCount=0", "KeyCount=x"));
+        var damaged = File.ReadAllText(List);
+        w = ToSummary("/usr/bin/bc", "计算器");
+        Assert.Single(Ui.Answer("OK", w.NextBtn.PerformClick));
+        Assert.True(w.Visible);
+        Assert.Equal(damaged, File.ReadAllText(List));
+        w.Close();
     }
 }
