@@ -1759,8 +1759,8 @@ namespace BackupWizard
                     Section = new string(' ', 100);
                     Item = new ListViewItem();
                     Text = new string(' ', 100);
-                    Path = new string(' ', 100);
-                    Args = new string(' ', 100);
+                    Path = new string(' ', 1024);
+                    Args = new string(' ', 1024);
                     WindowState = new string(' ', 100);
 
                     str2 = "KeyTree";
@@ -1777,12 +1777,12 @@ namespace BackupWizard
                     str2 = "Path";
                     str1 = "";
                     zStr1 = PathList + ((char)0);
-                    GetPrivateProfileString(ref Section, ref str2, ref str1, ref Path, 100, ref zStr1);
+                    GetPrivateProfileString(ref Section, ref str2, ref str1, ref Path, 1024, ref zStr1);
 
                     str2 = "Args";
                     str1 = "";
                     zStr1 = PathList + ((char)0);
-                    GetPrivateProfileString(ref Section, ref str2, ref str1, ref Args, 100, ref zStr1);
+                    GetPrivateProfileString(ref Section, ref str2, ref str1, ref Args, 1024, ref zStr1);
 
                     str2 = "WindowState";
                     str1 = "";

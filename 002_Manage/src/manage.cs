@@ -979,8 +979,8 @@ namespace Manage
 				{
 					toAdd = new ListViewItem();
 					keyname = new string(' ', 100);
-					keyPath = new string(' ', 100);
-					keyArgs = new string(' ', 100);
+					keyPath = new string(' ', 1024);
+					keyArgs = new string(' ', 1024);
 					keyWin = new string(' ', 100);
 					theKey = new string(' ', 100);
 
@@ -999,13 +999,13 @@ namespace Manage
 
 					keyname1 = "Path";
 					keyname2 = "";
-					keylength = 100;
+					keylength = 1024;
 					keyvalue1 = string.Concat(PathList, ""); //添加到结尾					//目标变量
 					GetPrivateProfileString(ref theKey, ref keyname1, ref keyname2, ref keyPath, keylength, ref keyvalue1);
 
 					keyname1 = "Args";
 					keyname2 = "";
-					keylength = 100;
+					keylength = 1024;
 					keyvalue1 = string.Concat(PathList, ""); //添加到结尾					//目标变量
 					GetPrivateProfileString(ref theKey, ref keyname1, ref keyname2, ref keyArgs, keylength, ref keyvalue1);
 

@@ -1020,8 +1020,8 @@ namespace AddWizard
 
                     var loop1 = new System.Windows.Forms.ListViewItem();
                     var Name = new string(' ', 100);
-                    var Path = new string(' ', 100);
-                    var Args = new string(' ', 100);
+                    var Path = new string(' ', 1024);
+                    var Args = new string(' ', 1024);
                     var WindowState = new string(' ', 100);
                     var SubKey = new string(' ', 100);
                     section = "KeyTree";
@@ -1036,11 +1036,11 @@ namespace AddWizard
                     key = "Path";
                     defaultValue = "";
                     file = PathList + "";
-                    GetPrivateProfileString(ref SubKey, ref key, ref defaultValue, ref Path, 100, ref file);
+                    GetPrivateProfileString(ref SubKey, ref key, ref defaultValue, ref Path, 1024, ref file);
                     key = "Args";
                     defaultValue = "";
                     file = PathList + "";
-                    GetPrivateProfileString(ref SubKey, ref key, ref defaultValue, ref Args, 100, ref file);
+                    GetPrivateProfileString(ref SubKey, ref key, ref defaultValue, ref Args, 1024, ref file);
                     key = "WindowState";
                     defaultValue = "";
                     file = PathList + "";
