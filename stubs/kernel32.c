@@ -6,6 +6,7 @@
 #include <string.h>
 #include <strings.h>
 #include <ctype.h>
+#include <limits.h>
 
 static char *trim(char *s)
 {
@@ -33,7 +34,8 @@ static char *load(const char *path)
     fseek(f, 0, SEEK_END);
     n = ftell(f);
     rewind(f);
-    text = malloc(n + 1);
+    text = n >= 0 && n < LONG_MAX ? malloc(n + 1) : NULL; /* a folder gives LONG_MAX */
+    if (!text) { fclose(f); return NULL; }
     n = (long)fread(text, 1, n, f);
     text[n] = 0;
     fclose(f);
