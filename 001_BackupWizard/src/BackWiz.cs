@@ -89,7 +89,10 @@ namespace BackupWizard
 
         private static int WritePrivateProfileString(ref string lpApplicationName, ref string lpKeyName, ref string lpString, ref string lpFileName)
         {
-            return WritePrivateProfileStringA(lpApplicationName, lpKeyName, lpString, lpFileName);
+            //写入失败时返回0，抛出异常交给调用处的出错处理
+            if (WritePrivateProfileStringA(lpApplicationName, lpKeyName, lpString, lpFileName) == 0)
+                throw new System.IO.IOException(lpFileName);
+            return 1;
         }
 
         internal virtual RadioButton d1
@@ -1719,7 +1722,7 @@ namespace BackupWizard
             catch (Exception ex1)
             {
                 ProjectData.SetProjectError(ex1);
-                MessageBox.Show("SmartRun在试图打开应用程序列表时出现了错误，您的列表文件可能已经被损坏。如果您有备份，请使用导入、导出向导恢复您的程序列表。", "错误", MessageBoxButtons.OK,
+                MessageBox.Show("SmartRun在试图写入应用程序列表时出现了错误。请确定您有读写文件的权利，并保证目标磁盘上有足够的剩余空间。", "错误", MessageBoxButtons.OK,
                     MessageBoxIcon.Error);
                 ProjectData.ClearProjectError();
             }
@@ -1799,7 +1802,7 @@ namespace BackupWizard
             catch (Exception ex1)
             {
                 ProjectData.SetProjectError(ex1);
-                MessageBox.Show("SmartRun在试图写入应用程序列表时出现了错误。请确定您有读写文件的权利，并保证目标磁盘上有足够的剩余空间。",
+                MessageBox.Show("SmartRun在试图打开应用程序列表时出现了错误，您的列表文件可能已经被损坏。如果您有备份，请使用导入、导出向导恢复您的程序列表。",
                     "错误", MessageBoxButtons.OK, MessageBoxIcon.Error);
                 ProjectData.ClearProjectError();
             }

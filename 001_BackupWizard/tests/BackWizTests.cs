@@ -87,6 +87,10 @@ public class BackWizTests
         var w = ToSummary(true, Sml);
         Assert.Empty(Ui.Answer("OK", w.NextBtn.PerformClick));
         Assert.Equal(Ui.ReadList(List), Ui.ReadList(Sml));
+        // A backup that cannot be written says so rather than exit as if it were done.
+        w = ToSummary(true, Ui.StartupFile("UserDate"));
+        Assert.Equal(new[] { "SmartRun在试图写入应用程序列表时出现了错误。请确定您有读写文件的权利，并保证目标磁盘上有足够的剩余空间。" },
+            Ui.Answer("OK", w.NextBtn.PerformClick));
     }
 
     [Fact]

@@ -1064,7 +1064,10 @@ namespace AddWizard
         private static extern int WritePrivateProfileStringA(string lpApplicationName, string lpKeyName, string lpString, string lpFileName);
         private static int WritePrivateProfileString(ref string lpApplicationName, ref string lpKeyName, ref string lpString, ref string lpFileName)
         {
-            return WritePrivateProfileStringA(lpApplicationName, lpKeyName, lpString, lpFileName);
+            //写入失败时返回0，抛出异常交给调用处的出错处理
+            if (WritePrivateProfileStringA(lpApplicationName, lpKeyName, lpString, lpFileName) == 0)
+                throw new System.IO.IOException(lpFileName);
+            return 1;
         }
         private void WriteList(string WriteTo)
         {
