@@ -1469,13 +1469,14 @@ namespace BackupWizard
             else
             {
                 this.ReadList(true, System.Windows.Forms.Application.StartupPath + "\\UserDate\\FileList.srl");
+                //备份文件读不出时不写入，以免程序列表丢失
                 if (this.d1.Checked == true)
                 {
-                    this.ReadList(true, this.pathb.Text);
+                    if (!this.ReadList(true, this.pathb.Text)) return;
                 }
                 else
                 {
-                    this.ReadList(false, this.pathb.Text);
+                    if (!this.ReadList(false, this.pathb.Text)) return;
                 }
                 this.WriteList(System.Windows.Forms.Application.StartupPath + "\\UserDate\\FileList.srl");
                 Application.Exit();
@@ -1728,7 +1729,7 @@ namespace BackupWizard
             }
         }
 
-        private void ReadList(bool ClearALL, string PathList)
+        private bool ReadList(bool ClearALL, string PathList)
         {
             bool consts = true;
             try
@@ -1798,6 +1799,7 @@ namespace BackupWizard
                     Item.SubItems.Add(WindowState.Trim());
                     this.FileList.Items.Add(Item);
                 }
+                return true;
             }
             catch (Exception ex1)
             {
@@ -1805,6 +1807,7 @@ namespace BackupWizard
                 MessageBox.Show("SmartRun在试图打开应用程序列表时出现了错误，您的列表文件可能已经被损坏。如果您有备份，请使用导入、导出向导恢复您的程序列表。",
                     "错误", MessageBoxButtons.OK, MessageBoxIcon.Error);
                 ProjectData.ClearProjectError();
+                return false;
             }
         }
     }

@@ -103,6 +103,14 @@ public class BackWizTests
         var w = ToSummary(false, Sml, replace: true);
         Assert.Empty(Ui.Answer("OK", w.NextBtn.PerformClick));
         Assert.Equal(new[] { "丙|/home/用户/文档/常用工具/某某公司出品的软件/某某软件二零零三版/程序目录/启动程序.exe|-丙|正常" }, Ui.ReadList(List));
+        // A file that cannot be read as a list leaves the list as it is and the wizard open.
+        var before = System.IO.File.ReadAllText(List);
+        System.IO.File.Delete(Sml);
+        w = ToSummary(false, Sml, replace: true);
+        Assert.Single(Ui.Answer("OK", w.NextBtn.PerformClick));
+        Assert.True(w.Visible);
+        Assert.Equal(before, System.IO.File.ReadAllText(List));
+        w.Close();
     }
 
     [Fact]
