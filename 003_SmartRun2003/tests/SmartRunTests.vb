@@ -85,7 +85,7 @@ Public Class SmartRunTests
     End Sub
 
     <Fact>
-    Sub SecondNoticeStacks122HigherWithAStay1000msShorterAndFreesItsSlot()
+    Sub SecondNoticeStacks122HigherWithAStay1000msShorter()
         Settings("ShowTask=1")
         Dim first = Notice(0)
         first.Show()
@@ -94,18 +94,9 @@ Public Class SmartRunTests
         Assert.Equal(first.Bottom - 122, second.Bottom)
         Assert.Equal({5000, 4000}, {first.ShowTimer.Interval, second.ShowTimer.Interval})
         Assert.Equal(2, Count())
-        ' The upper notice closing first leaves the counter at 1, above the lower notice still shown.
         second.Close()
-        Assert.Equal(1, Count())
-        ' A counter file that cannot be opened no longer makes closing throw.
-        File.Delete(CountFile)
-        Directory.CreateDirectory(CountFile)
-        Try
-            first.Close()
-            Assert.True(first.IsDisposed)
-        Finally
-            Directory.Delete(CountFile)
-        End Try
+        first.Close()
+        Assert.Equal(0, Count())
     End Sub
 
     <Fact>

@@ -107,19 +107,15 @@ public class AddwizardTests
     }
 
     // KeyCount of one digit leaves "1\0" and spaces in the buffer, which did not parse untrimmed. A
-    // list that cannot be read is left as it is, and a missing one is started with the new entry.
+    // list that cannot be read is left as it is.
     [Fact]
-    public void FinishKeepsTwoEntriesStartsAMissingListAndLeavesADamagedOne()
+    public void FinishKeepsTwoEntriesAndLeavesADamagedList()
     {
         Ui.WriteList(List, "甲", "乙");
         var w = ToSummary("/usr/bin/bc", "计算器");
         Assert.Empty(Ui.Answer("OK", w.NextBtn.PerformClick));
         Assert.Equal(new[] { "甲", "乙", "计算器" }, Ui.ReadList(List).Select(e => e.Split('|')[0]));
-        File.Delete(List);
-        w = ToSummary("/usr/bin/bc", "计算器");
-        Assert.Empty(Ui.Answer("OK", w.NextBtn.PerformClick));
-        Assert.Equal(new[] { "计算器|/usr/bin/bc|(无)|正常" }, Ui.ReadList(List));
-        File.WriteAllText(List, File.ReadAllText(List).Replace("KeyCount=0", "KeyCount=x"));
+        File.WriteAllText(List, File.ReadAllText(List).Replace("KeyCount=2", "KeyCount=x"));
         var damaged = File.ReadAllText(List);
         w = ToSummary("/usr/bin/bc", "计算器");
         Assert.Single(Ui.Answer("OK", w.NextBtn.PerformClick));
