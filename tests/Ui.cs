@@ -38,6 +38,9 @@ static class Ui
 
     public static bool Front(Control c) => c.Parent.Controls.GetChildIndex(c) == 0;
 
+    // A path of 118 UTF-8 bytes, longer than the 100-byte buffers that the list was once read into.
+    public const string LongPath = "/home/用户/文档/常用工具/某某公司出品的软件/某某软件二零零三版/程序目录/启动程序.exe";
+
     // A list file as the programs write it: [KeyTree] with KeyCount and KeyN, a section per entry.
     public static void WriteList(string path, params string[] names)
     {

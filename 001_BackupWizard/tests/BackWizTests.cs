@@ -99,10 +99,10 @@ public class BackWizTests
         Ui.WriteList(List, "甲", "乙");
         Ui.WriteList(Sml, "丙");
         // A path longer than 100 bytes is restored whole.
-        System.IO.File.WriteAllText(Sml, System.IO.File.ReadAllText(Sml).Replace("Path=/bin/丙", "Path=/home/用户/文档/常用工具/某某公司出品的软件/某某软件二零零三版/程序目录/启动程序.exe"));
+        System.IO.File.WriteAllText(Sml, System.IO.File.ReadAllText(Sml).Replace("Path=/bin/丙", "Path=" + Ui.LongPath));
         var w = ToSummary(false, Sml, replace: true);
         Assert.Empty(Ui.Answer("OK", w.NextBtn.PerformClick));
-        Assert.Equal(new[] { "丙|/home/用户/文档/常用工具/某某公司出品的软件/某某软件二零零三版/程序目录/启动程序.exe|-丙|正常" }, Ui.ReadList(List));
+        Assert.Equal(new[] { "丙|" + Ui.LongPath + "|-丙|正常" }, Ui.ReadList(List));
         // A file that cannot be read as a list leaves the list as it is and the wizard open.
         var before = System.IO.File.ReadAllText(List);
         System.IO.File.Delete(Sml);

@@ -57,14 +57,14 @@ public class ManageTests
         var names = Enumerable.Range(0, 11).Select(i => "程序" + i).ToArray();
         Ui.WriteList(List, names);
         // A path longer than 100 bytes comes back whole, not cut or as the read error box.
-        File.WriteAllText(List, File.ReadAllText(List).Replace("Path=/bin/程序5\r", "Path=/home/用户/文档/常用工具/某某公司出品的软件/某某软件二零零三版/程序目录/启动程序.exe\r"));
+        File.WriteAllText(List, File.ReadAllText(List).Replace("Path=/bin/程序5\r", "Path=" + Ui.LongPath + "\r"));
         var w = Open("SearchEngineer=Google", "ShowTask=1", "History=0", "PlayWave=1", "CombineRun=0", "IncludeCmd=1", "TransparentInMain=1");
         Assert.Equal(new[] { true, true, false, true, false, true, false, true, true },
             new[] { w.runcheck.Checked, w.se2check.Checked, w.hischeck.Checked, w.wavcheck.Checked, w.dlgcheck.Checked,
                 w.cmdcheck.Checked, w.op1check.Checked, w.op2check.Checked, w.opbar.Enabled });
         Assert.True(w.taskcheck.Checked);
         Assert.Equal(names, w.FileList.Items.Cast<ListViewItem>().Select(i => i.Text.TrimEnd('\0')));
-        Assert.Equal("/home/用户/文档/常用工具/某某公司出品的软件/某某软件二零零三版/程序目录/启动程序.exe", w.FileList.Items[5].SubItems[1].Text.TrimEnd('\0'));
+        Assert.Equal(Ui.LongPath, w.FileList.Items[5].SubItems[1].Text.TrimEnd('\0'));
         Assert.Same(w.IconList, w.FileList.StateImageList);
         Assert.Equal(11, w.IconList.Images.Count);
         Assert.Equal(Enumerable.Range(0, 11), w.FileList.Items.Cast<ListViewItem>().Select(i => i.StateImageIndex));

@@ -74,7 +74,7 @@ public class AddwizardTests
         var names = Enumerable.Range(0, 1001).Select(i => "程序" + i).ToArray();
         Ui.WriteList(List, names);
         // A path longer than 100 bytes is written back whole.
-        File.WriteAllText(List, File.ReadAllText(List).Replace("Path=/bin/程序5\r", "Path=/home/用户/文档/常用工具/某某公司出品的软件/某某软件二零零三版/程序目录/启动程序.exe\r"));
+        File.WriteAllText(List, File.ReadAllText(List).Replace("Path=/bin/程序5\r", "Path=" + Ui.LongPath + "\r"));
         var before = Ui.ReadList(List);
         var w = ToSummary("/usr/bin/bc", "计算器");
         Assert.Empty(Ui.Answer("OK", w.NextBtn.PerformClick));
