@@ -1281,11 +1281,11 @@ namespace BackupWizard
         {
             if (this.SaveList.ShowDialog() == System.Windows.Forms.DialogResult.OK)
             {
-                string patx = this.SaveList.FileName;
-                if (patx.Length != 0)
+                string fileName = this.SaveList.FileName;
+                if (fileName.Length != 0)
                 {
                     this.FileIndex1 = this.SaveList.FilterIndex;
-                    this.patha.Text = patx;
+                    this.patha.Text = fileName;
                 }
             }
         }
@@ -1294,19 +1294,17 @@ namespace BackupWizard
         {
             if (this.FileChoice.ShowDialog() == System.Windows.Forms.DialogResult.OK)
             {
-                string patx = this.FileChoice.FileName;
-                if (patx.Length != 0)
+                string fileName = this.FileChoice.FileName;
+                if (fileName.Length != 0)
                 {
                     this.FileIndex = this.FileChoice.FilterIndex;
                     try
                     {
-                        this.pathb.Text = patx;
+                        this.pathb.Text = fileName;
                     }
-                    catch (Exception ex)
+                    catch (Exception)
                     {
-                        ProjectData.SetProjectError(ex);
-                        MessageBox.Show(string.Format("您选择的文件名称是无效的", patx), "错误", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
-                        ProjectData.ClearProjectError();
+                        MessageBox.Show(string.Format("您选择的文件名称是无效的", fileName), "错误", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                     }
                 }
             }
@@ -1314,13 +1312,9 @@ namespace BackupWizard
 
         private void NextBtn_Click(object sender, System.EventArgs e)
         {
-            bool consts = true;
             if (this.NextBtn.Text != "完成")
             {
-                checked
-                {
-                    this.nowstep += 1;
-                }
+                this.nowstep += 1;
                 switch (this.nowstep)
                 {
                     case 1:
@@ -1332,7 +1326,7 @@ namespace BackupWizard
                         this.tips2b.Visible = false;
                         break;
                     case 2:
-                        if (this.c1.Checked == consts)
+                        if (this.c1.Checked)
                         {
                             this.step2a.BringToFront();
                             this.tips2a.Visible = true;
@@ -1366,7 +1360,7 @@ namespace BackupWizard
                         }
                         break;
                     case 3:
-                        if (this.c2.Checked == consts)
+                        if (this.c2.Checked)
                         {
                             this.step3.BringToFront();
                             this.tips2b.Visible = false;
@@ -1378,14 +1372,12 @@ namespace BackupWizard
                         {
                             this.welcome.BringToFront();
                             this.pfinish.BringToFront();
-                            if (this.c1.Checked == consts)
+                            if (this.c1.Checked)
                             {
                                 this.ReArgs.Text = "备份当前的程序列表";
                                 if (this.patha.Text.Length > 30)
                                 {
-                                    string command;
-                                    command = Strings.Left(this.patha.Text, 27) + "...";
-                                    this.RePath.Text = command;
+                                    this.RePath.Text = Strings.Left(this.patha.Text, 27) + "...";
                                 }
                                 else
                                 {
@@ -1397,9 +1389,7 @@ namespace BackupWizard
                                 this.ReArgs.Text = "从一个选定的.sml 文件还原程序标识";
                                 if (this.pathb.Text.Length > 30)
                                 {
-                                    string command;
-                                    command = Strings.Left(this.pathb.Text, 27) + "...";
-                                    this.RePath.Text = command;
+                                    this.RePath.Text = Strings.Left(this.pathb.Text, 27) + "...";
                                 }
                                 else
                                 {
@@ -1412,14 +1402,12 @@ namespace BackupWizard
                     case 4:
                         this.welcome.BringToFront();
                         this.pfinish.BringToFront();
-                        if (this.c1.Checked == consts)
+                        if (this.c1.Checked)
                         {
                             this.ReArgs.Text = "备份当前的程序列表";
                             if (this.patha.Text.Length > 30)
                             {
-                                string command;
-                                command = Strings.Left(this.patha.Text, 27) + "...";
-                                this.RePath.Text = command;
+                                this.RePath.Text = Strings.Left(this.patha.Text, 27) + "...";
                             }
                             else
                             {
@@ -1429,23 +1417,17 @@ namespace BackupWizard
                         else
                         {
                             this.ReArgs.Text = "从一个选定的.sml 文件还原程序标识";
-                            if (this.d1.Checked == true)
+                            if (this.d1.Checked)
                             {
-                                Label tmp1;
-                                tmp1 = this.ReArgs;
-                                tmp1.Text = tmp1.Text + "\r方式：" + this.d1.Text;
+                                this.ReArgs.Text += "\r方式：" + this.d1.Text;
                             }
                             else
                             {
-                                Label tmp2;
-                                tmp2 = this.ReArgs;
-                                tmp2.Text = tmp2.Text + "\r方式：" + this.d2.Text;
+                                this.ReArgs.Text += "\r方式：" + this.d2.Text;
                             }
                             if (this.pathb.Text.Length > 30)
                             {
-                                string command;
-                                command = Strings.Left(this.pathb.Text, 27) + "...";
-                                this.RePath.Text = command;
+                                this.RePath.Text = Strings.Left(this.pathb.Text, 27) + "...";
                             }
                             else
                             {
@@ -1470,7 +1452,7 @@ namespace BackupWizard
             {
                 this.ReadList(true, System.Windows.Forms.Application.StartupPath + "\\UserDate\\FileList.srl");
                 //备份文件读不出时不写入，以免程序列表丢失
-                if (this.d1.Checked == true)
+                if (this.d1.Checked)
                 {
                     if (!this.ReadList(true, this.pathb.Text)) return;
                 }
@@ -1539,11 +1521,7 @@ namespace BackupWizard
 
         private void BackBtn_Click(object sender, System.EventArgs e)
         {
-            bool consts = true;
-            checked
-            {
-                this.nowstep += -1;
-            }
+            this.nowstep -= 1;
 
             this.NextBtn.Enabled = true;
             switch (this.nowstep)
@@ -1564,7 +1542,7 @@ namespace BackupWizard
                 case 2:
                     this.MainP.BringToFront();
                     this.NextBtn.Text = "下一步(&N) >";
-                    if (this.c1.Checked == consts)
+                    if (this.c1.Checked)
                     {
                         this.step2a.BringToFront();
                         this.tips2a.Visible = true;
@@ -1598,7 +1576,7 @@ namespace BackupWizard
                     }
                     break;
                 case 3:
-                    if (this.c2.Checked == consts)
+                    if (this.c2.Checked)
                     {
                         this.MainP.BringToFront();
                         this.step3.BringToFront();
@@ -1610,7 +1588,7 @@ namespace BackupWizard
                     else
                     {
                         this.MainP.BringToFront();
-                        if (this.c1.Checked == consts)
+                        if (this.c1.Checked)
                         {
                             this.step2a.BringToFront();
                             this.tips2a.Visible = true;
@@ -1661,98 +1639,79 @@ namespace BackupWizard
         {
             try
             {
-                string KeyBuild;
+                string Section;
                 string KeyName;
                 string KeyValue;
                 string FileTo;
-                KeyBuild = "KeyTree";
+                Section = "KeyTree";
                 KeyName = "KeyCount";
                 KeyValue = (this.FileList.Items.Count - 1).ToString();
-                FileTo = WriteTo + ((char)0);
-                WritePrivateProfileString(ref KeyBuild, ref KeyName, ref KeyValue, ref FileTo);
-                int consts = checked(this.FileList.Items.Count - 1);
-                for (int i = 0; i <= consts; i = checked(i + 1))
+                FileTo = WriteTo + '\0';
+                WritePrivateProfileString(ref Section, ref KeyName, ref KeyValue, ref FileTo);
+                for (int i = 0; i <= this.FileList.Items.Count - 1; i++)
                 {
-                    ListViewItem zItem;
-                    ListViewItem.ListViewSubItem zSubItem;
+                    ListViewItem item;
 
-                    zItem = this.FileList.Items[i];
-                    KeyBuild = "KeyTree";
+                    item = this.FileList.Items[i];
+                    Section = "KeyTree";
                     KeyName = "Key" + i.ToString();
-                    KeyValue = zItem.Text;
-                    FileTo = WriteTo + ((char)0);
-                    WritePrivateProfileString(ref KeyBuild, ref KeyName, ref KeyValue, ref FileTo);
-                    zItem.Text = KeyValue;
+                    KeyValue = item.Text;
+                    FileTo = WriteTo + '\0';
+                    WritePrivateProfileString(ref Section, ref KeyName, ref KeyValue, ref FileTo);
 
-                    KeyBuild = zItem.Text;
+                    Section = item.Text;
                     KeyName = "Name";
-                    KeyValue = zItem.Text;
-                    FileTo = WriteTo + ((char)0);
-                    WritePrivateProfileString(ref KeyBuild, ref KeyName, ref KeyValue, ref FileTo);
-                    zItem.Text = KeyValue;
-                    zItem.Text = KeyBuild;
+                    KeyValue = item.Text;
+                    FileTo = WriteTo + '\0';
+                    WritePrivateProfileString(ref Section, ref KeyName, ref KeyValue, ref FileTo);
 
-                    KeyBuild = zItem.Text;
+                    Section = item.Text;
                     KeyName = "Path";
-                    zSubItem = zItem.SubItems[1];
-                    KeyValue = zSubItem.Text;
-                    FileTo = WriteTo + ((char)0);
-                    WritePrivateProfileString(ref KeyBuild, ref KeyName, ref KeyValue, ref FileTo);
-                    zSubItem.Text = KeyValue;
-                    zItem.Text = KeyBuild;
+                    KeyValue = item.SubItems[1].Text;
+                    FileTo = WriteTo + '\0';
+                    WritePrivateProfileString(ref Section, ref KeyName, ref KeyValue, ref FileTo);
 
-                    KeyBuild = zItem.Text;
+                    Section = item.Text;
                     KeyName = "Args";
-                    zSubItem = zItem.SubItems[2];
-                    KeyValue = zSubItem.Text;
-                    FileTo = WriteTo + ((char)0);
-                    WritePrivateProfileString(ref KeyBuild, ref KeyName, ref KeyValue, ref FileTo);
-                    zSubItem.Text = KeyValue;
-                    zItem.Text = KeyBuild;
+                    KeyValue = item.SubItems[2].Text;
+                    FileTo = WriteTo + '\0';
+                    WritePrivateProfileString(ref Section, ref KeyName, ref KeyValue, ref FileTo);
 
-                    KeyBuild = zItem.Text;
+                    Section = item.Text;
                     KeyName = "WindowState";
-                    zSubItem = zItem.SubItems[3];
-                    KeyValue = zSubItem.Text;
-                    FileTo = WriteTo + ((char)0);
-                    WritePrivateProfileString(ref KeyBuild, ref KeyName, ref KeyValue, ref FileTo);
-                    zSubItem.Text = KeyValue;
-                    zItem.Text = KeyBuild;
+                    KeyValue = item.SubItems[3].Text;
+                    FileTo = WriteTo + '\0';
+                    WritePrivateProfileString(ref Section, ref KeyName, ref KeyValue, ref FileTo);
                 }
             }
-            catch (Exception ex1)
+            catch (Exception)
             {
-                ProjectData.SetProjectError(ex1);
                 MessageBox.Show("SmartRun在试图写入应用程序列表时出现了错误。请确定您有读写文件的权利，并保证目标磁盘上有足够的剩余空间。", "错误", MessageBoxButtons.OK,
                     MessageBoxIcon.Error);
-                ProjectData.ClearProjectError();
             }
         }
 
         private bool ReadList(bool ClearALL, string PathList)
         {
-            bool consts = true;
             try
             {
-                if (ClearALL == consts)
+                if (ClearALL)
                 {
                     this.FileList.Items.Clear();
                 }
                 int i;
-                string FullStr;
+                string KeyCount;
                 string str1;
                 string str2;
                 string str3;
-                string zStr1;
-                FullStr = new string(' ', 100);
+                string file;
+                KeyCount = new string(' ', 100);
                 str2 = "KeyTree";
                 str1 = "KeyCount";
                 str3 = "";
-                int consts1 = 100;
-                zStr1 = PathList + ((char)0);
-                GetPrivateProfileString(ref str2, ref str1, ref str3, ref FullStr, consts1, ref zStr1);
-                int consts2 = Conversions.ToInteger(FullStr.Trim());
-                for (i = 0; i <= consts2; i = checked(i + 1))
+                file = PathList + '\0';
+                GetPrivateProfileString(ref str2, ref str1, ref str3, ref KeyCount, 100, ref file);
+                for (i = 0; i <= Conversions.ToInteger(KeyCount.Trim()); i++)
                 {
                     ListViewItem Item;
                     string Section;
@@ -1770,28 +1729,28 @@ namespace BackupWizard
                     str2 = "KeyTree";
                     str1 = "Key" + i.ToString();
                     str3 = "";
-                    zStr1 = PathList + ((char)0);
-                    GetPrivateProfileString(ref str2, ref str1, ref str3, ref Section, 100, ref zStr1);
+                    file = PathList + '\0';
+                    GetPrivateProfileString(ref str2, ref str1, ref str3, ref Section, 100, ref file);
 
                     str2 = "Name";
                     str1 = "";
-                    zStr1 = PathList + ((char)0);
-                    GetPrivateProfileString(ref Section, ref str2, ref str1, ref Text, 100, ref zStr1);
+                    file = PathList + '\0';
+                    GetPrivateProfileString(ref Section, ref str2, ref str1, ref Text, 100, ref file);
 
                     str2 = "Path";
                     str1 = "";
-                    zStr1 = PathList + ((char)0);
-                    GetPrivateProfileString(ref Section, ref str2, ref str1, ref Path, 1024, ref zStr1);
+                    file = PathList + '\0';
+                    GetPrivateProfileString(ref Section, ref str2, ref str1, ref Path, 1024, ref file);
 
                     str2 = "Args";
                     str1 = "";
-                    zStr1 = PathList + ((char)0);
-                    GetPrivateProfileString(ref Section, ref str2, ref str1, ref Args, 1024, ref zStr1);
+                    file = PathList + '\0';
+                    GetPrivateProfileString(ref Section, ref str2, ref str1, ref Args, 1024, ref file);
 
                     str2 = "WindowState";
                     str1 = "";
-                    zStr1 = PathList + ((char)0);
-                    GetPrivateProfileString(ref Section, ref str2, ref str1, ref WindowState, 100, ref zStr1);
+                    file = PathList + '\0';
+                    GetPrivateProfileString(ref Section, ref str2, ref str1, ref WindowState, 100, ref file);
 
                     Item.Text = Text.Trim();
                     Item.SubItems.Add(Path.Trim());
@@ -1801,12 +1760,10 @@ namespace BackupWizard
                 }
                 return true;
             }
-            catch (Exception ex1)
+            catch (Exception)
             {
-                ProjectData.SetProjectError(ex1);
                 MessageBox.Show("SmartRun在试图打开应用程序列表时出现了错误，您的列表文件可能已经被损坏。如果您有备份，请使用导入、导出向导恢复您的程序列表。",
                     "错误", MessageBoxButtons.OK, MessageBoxIcon.Error);
-                ProjectData.ClearProjectError();
                 return false;
             }
         }
