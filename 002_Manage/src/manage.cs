@@ -577,6 +577,8 @@ namespace Manage
 			base.Dispose(disposing);
 		}
 
+		#endregion
+
 		#region  选项存取部分。。。 
 
 		//输入的字符串按值传递：Mono 按原字符数读回 VBByRefStr 的 UTF-8 字节，会截断中文并出错；只有返回缓冲区用 VBByRefStr
@@ -601,11 +603,11 @@ namespace Manage
 
 		private void ClearBack()
 		{
-			updatenow.Font = new Font("新宋体", 9, FontStyle.Regular, GraphicsUnit.Point, (byte) (134));
-			ManageName.Font = new Font("新宋体", 9, FontStyle.Regular, GraphicsUnit.Point, (byte) (134));
-			Advanced.Font = new Font("新宋体", 9, FontStyle.Regular, GraphicsUnit.Point, (byte) (134));
-			helpcenter.Font = new Font("新宋体", 9, FontStyle.Regular, GraphicsUnit.Point, (byte) (134));
-			AddName.Font = new Font("新宋体", 9, FontStyle.Regular, GraphicsUnit.Point, (byte) (134));
+			updatenow.Font = new Font("新宋体", 9, FontStyle.Regular, GraphicsUnit.Point, 134);
+			ManageName.Font = new Font("新宋体", 9, FontStyle.Regular, GraphicsUnit.Point, 134);
+			Advanced.Font = new Font("新宋体", 9, FontStyle.Regular, GraphicsUnit.Point, 134);
+			helpcenter.Font = new Font("新宋体", 9, FontStyle.Regular, GraphicsUnit.Point, 134);
+			AddName.Font = new Font("新宋体", 9, FontStyle.Regular, GraphicsUnit.Point, 134);
 
 			AddName.BackColor = Color.Transparent;
 			AddName.ForeColor = Color.White;
@@ -657,7 +659,7 @@ namespace Manage
 			cap.Text = AddName.Text;
 			tip.Text = "使用SmartRun 的各类向导。";
 			p3.BringToFront();
-			AddName.Font = new Font("新宋体", 9, FontStyle.Bold, GraphicsUnit.Point, (byte) (134));
+			AddName.Font = new Font("新宋体", 9, FontStyle.Bold, GraphicsUnit.Point, 134);
 		}
 		private void AddName_MouseMove(Object sender, System.Windows.Forms.MouseEventArgs e)
 		{
@@ -675,7 +677,7 @@ namespace Manage
 			cap.Text = ManageName.Text;
 			tip.Text = "察看现有的程序标识，并对其进行修改。";
 			p2.BringToFront();
-			ManageName.Font = new Font("新宋体", 9, FontStyle.Bold, GraphicsUnit.Point, (byte) (134));
+			ManageName.Font = new Font("新宋体", 9, FontStyle.Bold, GraphicsUnit.Point, 134);
 		}
 		private void managename_MouseMove(Object sender, System.Windows.Forms.MouseEventArgs e)
 		{
@@ -694,7 +696,7 @@ namespace Manage
 			cap.Text = Advanced.Text;
 			tip.Text = "更改SmartRun 2003 的各项设置。";
 			p4.BringToFront();
-			Advanced.Font = new Font("新宋体", 9, FontStyle.Bold, GraphicsUnit.Point, (byte) (134));
+			Advanced.Font = new Font("新宋体", 9, FontStyle.Bold, GraphicsUnit.Point, 134);
 		}
 		private void Advanced_MouseMove(Object sender, System.Windows.Forms.MouseEventArgs e)
 		{
@@ -712,7 +714,7 @@ namespace Manage
 			cap.Text = "欢迎使用SmartRun 管理模块";
 			tip.Text = "该管理模块帮助您设置SmartRun，以您的方便工作。";
 			p1.BringToFront();
-			helpcenter.Font = new Font("新宋体", 9, FontStyle.Bold, GraphicsUnit.Point, (byte) (134));
+			helpcenter.Font = new Font("新宋体", 9, FontStyle.Bold, GraphicsUnit.Point, 134);
 		}
 		private void helpcenter_MouseMove(Object sender, System.Windows.Forms.MouseEventArgs e)
 		{
@@ -730,7 +732,7 @@ namespace Manage
 			cap.Text = updatenow.Text;
 			tip.Text = "访问SmartRun 的产品主页，察看相关更新。";
 			p5.BringToFront();
-			updatenow.Font = new Font("新宋体", 9, FontStyle.Bold, GraphicsUnit.Point, (byte) (134));
+			updatenow.Font = new Font("新宋体", 9, FontStyle.Bold, GraphicsUnit.Point, 134);
 		}
 		private void updatenow_MouseMove(Object sender, System.Windows.Forms.MouseEventArgs e)
 		{
@@ -763,7 +765,7 @@ namespace Manage
 			cap.Text = "欢迎使用SmartRun 管理模块";
 			tip.Text = "该管理模块帮助您设置SmartRun，以您的方便工作。";
 			p1.BringToFront();
-			helpcenter.Font = new Font("新宋体", 9, FontStyle.Bold, GraphicsUnit.Point, (byte) (134));
+			helpcenter.Font = new Font("新宋体", 9, FontStyle.Bold, GraphicsUnit.Point, 134);
 
 		}
 
@@ -821,7 +823,7 @@ namespace Manage
 				string keyname2 = "SearchEngineer";
 				string keyvalue1 = "";
 				int keylength = 100;
-				string KeyIniPath = string.Concat(settingpath, ""); //添加到结尾
+				string KeyIniPath = settingpath;
 				GetPrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref engine, keylength, ref KeyIniPath);
 				if ((string.CompareOrdinal(engine.Trim(), "Google" + '\0') == 0))
 				{
@@ -837,7 +839,7 @@ namespace Manage
 				keyname2 = "ShowTask";
 				keyvalue1 = "";
 				keylength = 100;
-				KeyIniPath = string.Concat(settingpath, ""); //添加到结尾
+				KeyIniPath = settingpath;
 				GetPrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref task, keylength, ref KeyIniPath);
 				if ((string.CompareOrdinal(task.Trim(), ("1" + '\0')) == 0))
 				{
@@ -849,7 +851,7 @@ namespace Manage
 				keyname2 = "History";
 				keyvalue1 = "";
 				keylength = 100;
-				KeyIniPath = string.Concat(settingpath, ""); //添加到结尾
+				KeyIniPath = settingpath;
 				GetPrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref history, keylength, ref KeyIniPath);
 				if ((string.CompareOrdinal(history.Trim(), ("1" + '\0')) == 0))
 				{
@@ -861,7 +863,7 @@ namespace Manage
 				keyname2 = "PlayWave";
 				keyvalue1 = "";
 				keylength = 100;
-				KeyIniPath = string.Concat(settingpath, ""); //添加到结尾
+				KeyIniPath = settingpath;
 				GetPrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref wav, keylength, ref KeyIniPath);
 				if ((string.CompareOrdinal(wav.Trim(), ("1" + '\0')) == 0))
 				{
@@ -873,7 +875,7 @@ namespace Manage
 				keyname2 = "CombineRun";
 				keyvalue1 = "";
 				keylength = 100;
-				KeyIniPath = string.Concat(settingpath, ""); //添加到结尾
+				KeyIniPath = settingpath;
 				GetPrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref combine, keylength, ref KeyIniPath);
 				if ((string.CompareOrdinal(combine.Trim(), ("1" + '\0')) == 0))
 				{
@@ -885,7 +887,7 @@ namespace Manage
 				keyname2 = "IncludeCmd";
 				keyvalue1 = "";
 				keylength = 100;
-				KeyIniPath = string.Concat(settingpath, ""); //添加到结尾
+				KeyIniPath = settingpath;
 				GetPrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref incmd, keylength, ref KeyIniPath);
 				if ((string.CompareOrdinal(incmd.Trim(), ("1" + '\0')) == 0))
 				{
@@ -897,7 +899,7 @@ namespace Manage
 				keyname2 = "TransparentInTask";
 				keyvalue1 = "";
 				keylength = 100;
-				KeyIniPath = string.Concat(settingpath, ""); //添加到结尾
+				KeyIniPath = settingpath;
 				GetPrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref optask, keylength, ref KeyIniPath);
 				if ((string.CompareOrdinal(optask.Trim(), ("1" + '\0')) == 0))
 				{
@@ -909,7 +911,7 @@ namespace Manage
 				keyname2 = "TransparentInMain";
 				keyvalue1 = "";
 				keylength = 100;
-				KeyIniPath = string.Concat(settingpath, ""); //添加到结尾
+				KeyIniPath = settingpath;
 				GetPrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref opmain, keylength, ref KeyIniPath);
 				if ((string.CompareOrdinal(opmain.Trim(), ("1" + '\0')) == 0))
 				{
@@ -922,7 +924,7 @@ namespace Manage
 				keyname2 = "Opacity";
 				keyvalue1 = "";
 				keylength = 100;
-				KeyIniPath = string.Concat(settingpath, ""); //添加到结尾
+				KeyIniPath = settingpath;
 				GetPrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref opvalue, keylength, ref KeyIniPath);
 				opbar.Value = Convert.ToInt32(opvalue.Trim());
 			}
@@ -934,32 +936,24 @@ namespace Manage
 		//在第一个参数真时，将清空列表框
 		private void ReadList(bool ClearALL, string PathList)
 		{
-			bool temp = true;
 			try
 			{
 				//真则清空
-				if ((ClearALL == temp))
+				if (ClearALL)
 				{
 					FileList.Items.Clear();
 				}
 
 				//pl指示有几项，从for到next控制读取项到列表
 				string pl = new string(' ', 100);
-				//目前应写入的索引
-				int mm;
 				//写进去的目标
 				ListViewItem toAdd;
 				//原始读出的信息
 				string theKey, keyPath, keyArgs, keyWin, keyname;
-				//循环指示
-				int m;
 				//采用哪个节点
 				string KeyIniPath;
 				//目标变量
 				string KeyIniPath2;
-				//差异堆输出
-				string keyvalue;
-				//键值
 
 
 				//预设参数
@@ -969,13 +963,11 @@ namespace Manage
 				string keyvalue1 = "-1";
 				keyname = new string(' ', 100);
 				int keylength = 100;
-				KeyIniPath = string.Concat(PathList, ""); //添加到结尾
+				KeyIniPath = PathList;
 				//读取列表计数值
 				GetPrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref pl, keylength, ref KeyIniPath);
-				//初始计数值
-				int numx = 0;
 				//从0到总数循环写入列表
-				for (int num = numx; num <= Convert.ToInt32(pl.Trim()); num++)
+				for (int num = 0; num <= Convert.ToInt32(pl.Trim()); num++)
 				{
 					toAdd = new ListViewItem();
 					keyname = new string(' ', 100);
@@ -988,31 +980,31 @@ namespace Manage
 					keyname2 = "Key" + Convert.ToString(num);
 					keyvalue1 = "";
 					keylength = 100;
-					KeyIniPath2 = string.Concat(PathList, ""); //添加到结尾					//目标变量
+					KeyIniPath2 = PathList; //目标变量
 					GetPrivateProfileString(ref KeyIniPath, ref keyname2, ref keyvalue1, ref theKey, keylength, ref KeyIniPath2);
 
 					keyname1 = "Name";
 					keyname2 = "";
 					keylength = 100;
-					keyvalue1 = string.Concat(PathList, ""); //添加到结尾					//目标变量
+					keyvalue1 = PathList; //目标变量
 					GetPrivateProfileString(ref theKey, ref keyname1, ref keyname2, ref keyname, keylength, ref keyvalue1);
 
 					keyname1 = "Path";
 					keyname2 = "";
 					keylength = 1024;
-					keyvalue1 = string.Concat(PathList, ""); //添加到结尾					//目标变量
+					keyvalue1 = PathList; //目标变量
 					GetPrivateProfileString(ref theKey, ref keyname1, ref keyname2, ref keyPath, keylength, ref keyvalue1);
 
 					keyname1 = "Args";
 					keyname2 = "";
 					keylength = 1024;
-					keyvalue1 = string.Concat(PathList, ""); //添加到结尾					//目标变量
+					keyvalue1 = PathList; //目标变量
 					GetPrivateProfileString(ref theKey, ref keyname1, ref keyname2, ref keyArgs, keylength, ref keyvalue1);
 
 					keyname1 = "WindowState";
 					keyname2 = "";
 					keylength = 100;
-					keyvalue1 = string.Concat(PathList, ""); //添加到结尾					//目标变量
+					keyvalue1 = PathList; //目标变量
 					GetPrivateProfileString(ref theKey, ref keyname1, ref keyname2, ref keyWin, keylength, ref keyvalue1);
 
 					//写入读到的内容
@@ -1046,8 +1038,7 @@ namespace Manage
 				Icon Ico = ExtractIcon.GetIcon(FileList.Items[i].SubItems[1].Text, ExtractIcon.IconType.SmallIcon);
 
 				IconList.Images.Add(Ico);
-				System.Windows.Forms.ListViewItem tempVar = FileList.Items[i];
-				tempVar.StateImageIndex = index;
+				FileList.Items[i].StateImageIndex = index;
 				index = index + 1;
 
 				Ico.Dispose();
@@ -1105,8 +1096,7 @@ namespace Manage
 		{
 			//开机启动的设置处理
 			//读取注册表相应项
-			bool temp = true;
-			if ((runcheck.Checked == temp))
+			if (runcheck.Checked)
 			{
 				try
 				{
@@ -1145,7 +1135,7 @@ namespace Manage
 					keyname1 = "SmartRun 2003";
 					keyname2 = "SearchEngineer";
 					keyvalue1 = "Baidu";
-					KeyIniPath = string.Concat(settingpath, "");
+					KeyIniPath = settingpath;
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 				}
 				else
@@ -1153,7 +1143,7 @@ namespace Manage
 					keyname1 = "SmartRun 2003";
 					keyname2 = "SearchEngineer";
 					keyvalue1 = "Google";
-					KeyIniPath = string.Concat(settingpath, "");
+					KeyIniPath = settingpath;
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 				}
 
@@ -1163,7 +1153,7 @@ namespace Manage
 					keyname1 = "SmartRun 2003";
 					keyname2 = "ShowTask";
 					keyvalue1 = "1";
-					KeyIniPath = string.Concat(settingpath, "");
+					KeyIniPath = settingpath;
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 				}
 				else
@@ -1171,7 +1161,7 @@ namespace Manage
 					keyname1 = "SmartRun 2003";
 					keyname2 = "ShowTask";
 					keyvalue1 = "0";
-					KeyIniPath = string.Concat(settingpath, "");
+					KeyIniPath = settingpath;
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 				}
 
@@ -1181,7 +1171,7 @@ namespace Manage
 					keyname1 = "SmartRun 2003";
 					keyname2 = "History";
 					keyvalue1 = "1";
-					KeyIniPath = string.Concat(settingpath, "");
+					KeyIniPath = settingpath;
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 				}
 				else
@@ -1189,7 +1179,7 @@ namespace Manage
 					keyname1 = "SmartRun 2003";
 					keyname2 = "History";
 					keyvalue1 = "0";
-					KeyIniPath = string.Concat(settingpath, "");
+					KeyIniPath = settingpath;
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 				}
 
@@ -1199,7 +1189,7 @@ namespace Manage
 					keyname1 = "SmartRun 2003";
 					keyname2 = "PlayWave";
 					keyvalue1 = "1";
-					KeyIniPath = string.Concat(settingpath, "");
+					KeyIniPath = settingpath;
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 				}
 				else
@@ -1207,7 +1197,7 @@ namespace Manage
 					keyname1 = "SmartRun 2003";
 					keyname2 = "PlayWave";
 					keyvalue1 = "0";
-					KeyIniPath = string.Concat(settingpath, "");
+					KeyIniPath = settingpath;
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 				}
 
@@ -1217,7 +1207,7 @@ namespace Manage
 					keyname1 = "SmartRun 2003";
 					keyname2 = "CombineRun";
 					keyvalue1 = "1";
-					KeyIniPath = string.Concat(settingpath, "");
+					KeyIniPath = settingpath;
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 				}
 				else
@@ -1225,7 +1215,7 @@ namespace Manage
 					keyname1 = "SmartRun 2003";
 					keyname2 = "CombineRun";
 					keyvalue1 = "0";
-					KeyIniPath = string.Concat(settingpath, "");
+					KeyIniPath = settingpath;
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 				}
 
@@ -1235,7 +1225,7 @@ namespace Manage
 					keyname1 = "SmartRun 2003";
 					keyname2 = "IncludeCmd";
 					keyvalue1 = "1";
-					KeyIniPath = string.Concat(settingpath, "");
+					KeyIniPath = settingpath;
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 				}
 				else
@@ -1243,7 +1233,7 @@ namespace Manage
 					keyname1 = "SmartRun 2003";
 					keyname2 = "IncludeCmd";
 					keyvalue1 = "0";
-					KeyIniPath = string.Concat(settingpath, "");
+					KeyIniPath = settingpath;
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 				}
 
@@ -1253,13 +1243,13 @@ namespace Manage
 					keyname1 = "SmartRun 2003";
 					keyname2 = "TransparentInMain";
 					keyvalue1 = "1";
-					KeyIniPath = string.Concat(settingpath, "");
+					KeyIniPath = settingpath;
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 
 					keyname1 = "SmartRun 2003";
 					keyname2 = "Opacity";
 					keyvalue1 = Convert.ToString(opbar.Value);
-					KeyIniPath = string.Concat(settingpath, "");
+					KeyIniPath = settingpath;
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 				}
 				else
@@ -1267,7 +1257,7 @@ namespace Manage
 					keyname1 = "SmartRun 2003";
 					keyname2 = "TransparentInMain";
 					keyvalue1 = "0";
-					KeyIniPath = string.Concat(settingpath, "");
+					KeyIniPath = settingpath;
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 				}
 				//写入各项设置
@@ -1276,13 +1266,13 @@ namespace Manage
 					keyname1 = "SmartRun 2003";
 					keyname2 = "TransparentInTask";
 					keyvalue1 = "1";
-					KeyIniPath = string.Concat(settingpath, "");
+					KeyIniPath = settingpath;
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 
 					keyname1 = "SmartRun 2003";
 					keyname2 = "Opacity";
 					keyvalue1 = Convert.ToString(opbar.Value);
-					KeyIniPath = string.Concat(settingpath, "");
+					KeyIniPath = settingpath;
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 				}
 				else
@@ -1290,7 +1280,7 @@ namespace Manage
 					keyname1 = "SmartRun 2003";
 					keyname2 = "TransparentInTask";
 					keyvalue1 = "0";
-					KeyIniPath = string.Concat(settingpath, "");
+					KeyIniPath = settingpath;
 					WritePrivateProfileString(ref keyname1, ref keyname2, ref keyvalue1, ref KeyIniPath);
 				}
 			}
@@ -1339,77 +1329,53 @@ namespace Manage
 			{
 				//循环指示
 				int m;
-				//附加项
-				ListViewItem.ListViewSubItem childObj;
-				//prey变量
-				ListViewItem aPrey;
-				//kKeyName,kValue记录键的名称和键的值
-				string kKeyName, kValue;
+				//列表项
+				ListViewItem item;
 				//为写入初始化缓冲池
-				string p = "KeyTree";
-				string KeyIniPath;
+				string sSection = "KeyTree";
 
 				//写入记录数目
 				string sKeyName = "KeyCount";
 				string sKeyTemp = Convert.ToString(FileList.Items.Count - 1);
-				string sKey = string.Concat(WriteTo, "");
-				WritePrivateProfileString(ref p, ref sKeyName, ref sKeyTemp, ref sKey);
-				//初始循环变量
-				int numm = 0;
+				string sFile = WriteTo;
+				WritePrivateProfileString(ref sSection, ref sKeyName, ref sKeyTemp, ref sFile);
 
-				for (m = numm; m <= FileList.Items.Count - 1; m++)
+				for (m = 0; m <= FileList.Items.Count - 1; m++)
 				{
 					//在列表中“Key”+m：决绝对路径
-					KeyIniPath = "KeyTree";
+					sSection = "KeyTree";
 					sKeyName = "Key" + Convert.ToString(m);
-					aPrey = FileList.Items[m];
-					sKeyTemp = aPrey.Text;
-					sKey = string.Concat(WriteTo, "");
-					WritePrivateProfileString(ref KeyIniPath, ref sKeyName, ref sKeyTemp, ref sKey);
-					aPrey.Text = sKeyTemp;
+					item = FileList.Items[m];
+					sKeyTemp = item.Text;
+					sFile = WriteTo;
+					WritePrivateProfileString(ref sSection, ref sKeyName, ref sKeyTemp, ref sFile);
 
 					//写入Name
-					aPrey = FileList.Items[m];
-					KeyIniPath = aPrey.Text;
+					sSection = item.Text;
 					sKeyName = "Name";
-					aPrey = FileList.Items[m];
-					sKeyTemp = aPrey.Text;
-					sKey = string.Concat(WriteTo, "");
-					WritePrivateProfileString(ref KeyIniPath, ref sKeyName, ref sKeyTemp, ref sKey);
-					aPrey.Text = sKeyTemp;
-					aPrey.Text = KeyIniPath;
+					sKeyTemp = item.Text;
+					sFile = WriteTo;
+					WritePrivateProfileString(ref sSection, ref sKeyName, ref sKeyTemp, ref sFile);
 					//写入Path
-					aPrey = FileList.Items[m];
-					KeyIniPath = aPrey.Text;
+					sSection = item.Text;
 					sKeyName = "Path";
-					childObj = FileList.Items[m].SubItems[1];
-					sKeyTemp = childObj.Text;
-					sKey = string.Concat(WriteTo, "");
-					WritePrivateProfileString(ref KeyIniPath, ref sKeyName, ref sKeyTemp, ref sKey);
-					childObj.Text = sKeyTemp;
-					aPrey.Text = KeyIniPath;
+					sKeyTemp = item.SubItems[1].Text;
+					sFile = WriteTo;
+					WritePrivateProfileString(ref sSection, ref sKeyName, ref sKeyTemp, ref sFile);
 
 					//写入命令行
-					aPrey = FileList.Items[m];
-					KeyIniPath = aPrey.Text;
+					sSection = item.Text;
 					sKeyName = "Args";
-					childObj = FileList.Items[m].SubItems[2];
-					sKeyTemp = childObj.Text;
-					sKey = string.Concat(WriteTo, "");
-					WritePrivateProfileString(ref KeyIniPath, ref sKeyName, ref sKeyTemp, ref sKey);
-					childObj.Text = sKeyTemp;
-					aPrey.Text = KeyIniPath;
+					sKeyTemp = item.SubItems[2].Text;
+					sFile = WriteTo;
+					WritePrivateProfileString(ref sSection, ref sKeyName, ref sKeyTemp, ref sFile);
 
 					//写入窗口状态
-					aPrey = FileList.Items[m];
-					KeyIniPath = aPrey.Text;
+					sSection = item.Text;
 					sKeyName = "WindowState";
-					childObj = FileList.Items[m].SubItems[3];
-					sKeyTemp = childObj.Text;
-					sKey = string.Concat(WriteTo, "");
-					WritePrivateProfileString(ref KeyIniPath, ref sKeyName, ref sKeyTemp, ref sKey);
-					childObj.Text = sKeyTemp;
-					aPrey.Text = KeyIniPath;
+					sKeyTemp = item.SubItems[3].Text;
+					sFile = WriteTo;
+					WritePrivateProfileString(ref sSection, ref sKeyName, ref sKeyTemp, ref sFile);
 				}
 			}
 			catch (Exception ex)
@@ -1662,8 +1628,7 @@ namespace Manage
 
 		private void op1check_CheckedChanged(System.Object sender, System.EventArgs e)
 		{
-			bool temp = true;
-			if (op1check.Checked == temp | op2check.Checked == temp)
+			if (op1check.Checked | op2check.Checked)
 			{
 				opbar.Enabled = true;
 			}
@@ -1672,8 +1637,6 @@ namespace Manage
 				opbar.Enabled = false;
 			}
 		}
-
-		#endregion
 
 	}
 }
