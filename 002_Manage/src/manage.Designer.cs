@@ -31,8 +31,8 @@ namespace Manage
 			this.ColumnHeader3 = new System.Windows.Forms.ColumnHeader();
 			this.ColumnHeader4 = new System.Windows.Forms.ColumnHeader();
 			this.IconList = new System.Windows.Forms.ImageList(this.components);
-			this.modify = new System.Windows.Forms.Button();
-			this.poop = new System.Windows.Forms.Button();
+			this.remove = new System.Windows.Forms.Button();
+			this.edit = new System.Windows.Forms.Button();
 			this.Button2 = new System.Windows.Forms.Button();
 			this.p3 = new System.Windows.Forms.Panel();
 			this.way1 = new System.Windows.Forms.Button();
@@ -178,8 +178,8 @@ namespace Manage
 			// p2: 程序标识列表
 			//
 			this.p2.Controls.Add(this.FileList);
-			this.p2.Controls.Add(this.modify);
-			this.p2.Controls.Add(this.poop);
+			this.p2.Controls.Add(this.remove);
+			this.p2.Controls.Add(this.edit);
 			this.p2.Controls.Add(this.Button2);
 			this.p2.Name = "p2";
 			this.FileList.Columns.AddRange(new System.Windows.Forms.ColumnHeader[] { this.ColumnHeader1, this.ColumnHeader2, this.ColumnHeader3, this.ColumnHeader4 });
@@ -201,16 +201,16 @@ namespace Manage
 			this.ColumnHeader4.Width = 80;
 			this.IconList.ColorDepth = System.Windows.Forms.ColorDepth.Depth32Bit;
 			this.IconList.ImageSize = new System.Drawing.Size(16, 16);
-			this.modify.Enabled = false;
-			this.modify.Location = new System.Drawing.Point(12, 254);
-			this.modify.Name = "modify";
-			this.modify.Size = new System.Drawing.Size(80, 24);
-			this.modify.Text = "移除";
-			this.poop.Enabled = false;
-			this.poop.Location = new System.Drawing.Point(100, 254);
-			this.poop.Name = "poop";
-			this.poop.Size = new System.Drawing.Size(80, 24);
-			this.poop.Text = "修改";
+			this.remove.Enabled = false;
+			this.remove.Location = new System.Drawing.Point(12, 254);
+			this.remove.Name = "remove";
+			this.remove.Size = new System.Drawing.Size(80, 24);
+			this.remove.Text = "移除";
+			this.edit.Enabled = false;
+			this.edit.Location = new System.Drawing.Point(100, 254);
+			this.edit.Name = "edit";
+			this.edit.Size = new System.Drawing.Size(80, 24);
+			this.edit.Text = "修改";
 			this.Button2.Location = new System.Drawing.Point(358, 254);
 			this.Button2.Name = "Button2";
 			this.Button2.Size = new System.Drawing.Size(80, 24);

@@ -468,38 +468,38 @@ namespace Manage
 			}
 		}
 
-		private System.Windows.Forms.Button _modify;
-		internal virtual System.Windows.Forms.Button modify
+		private System.Windows.Forms.Button _remove;
+		internal virtual System.Windows.Forms.Button remove
 		{
-			get { return _modify; }
+			get { return _remove; }
 			set
 			{
-				if (_modify != null)
+				if (_remove != null)
 				{
-					_modify.Click -= new System.EventHandler(modify_Click);
+					_remove.Click -= new System.EventHandler(remove_Click);
 				}
-				_modify = value;
-				if (_modify != null)
+				_remove = value;
+				if (_remove != null)
 				{
-					_modify.Click += new System.EventHandler(modify_Click);
+					_remove.Click += new System.EventHandler(remove_Click);
 				}
 			}
 		}
 
-		private System.Windows.Forms.Button _poop;
-		internal virtual System.Windows.Forms.Button poop
+		private System.Windows.Forms.Button _edit;
+		internal virtual System.Windows.Forms.Button edit
 		{
-			get { return _poop; }
+			get { return _edit; }
 			set
 			{
-				if (_poop != null)
+				if (_edit != null)
 				{
-					_poop.Click -= new System.EventHandler(poop_Click);
+					_edit.Click -= new System.EventHandler(edit_Click);
 				}
-				_poop = value;
-				if (_poop != null)
+				_edit = value;
+				if (_edit != null)
 				{
-					_poop.Click += new System.EventHandler(poop_Click);
+					_edit.Click += new System.EventHandler(edit_Click);
 				}
 			}
 		}
@@ -526,7 +526,7 @@ namespace Manage
 
 		private ExtractIcon GetIconSys;
 		//注册表相应子键
-		private Microsoft.Win32.RegistryKey smartadd;
+		private Microsoft.Win32.RegistryKey localmachine;
 		private Microsoft.Win32.RegistryKey software;
 		private Microsoft.Win32.RegistryKey microsofts;
 		private Microsoft.Win32.RegistryKey winds;
@@ -546,8 +546,8 @@ namespace Manage
 			Load += new System.EventHandler(manage_Load);
 
 			//找到相应子键
-			smartadd = Registry.LocalMachine;
-			software = smartadd.OpenSubKey("SOFTWARE");
+			localmachine = Registry.LocalMachine;
+			software = localmachine.OpenSubKey("SOFTWARE");
 			microsofts = software.OpenSubKey("Microsoft");
 			winds = microsofts.OpenSubKey("Windows");
 			curf = winds.OpenSubKey("CurrentVersion");
@@ -1297,7 +1297,7 @@ namespace Manage
 
 		#region  高级修改界面函数 
 
-		private void modify_Click(System.Object sender, System.EventArgs e)
+		private void remove_Click(System.Object sender, System.EventArgs e)
 		{
 			//移除项
 			FileList.FocusedItem.Remove();
@@ -1310,16 +1310,16 @@ namespace Manage
 
 		private void FileList_SelectedIndexChanged(System.Object sender, System.EventArgs e)
 		{
-			//何时打开高级修改按钮与修改按钮
+			//何时打开移除按钮与修改按钮
 			if ((FileList.SelectedItems.Count != 0))
 			{
-				modify.Enabled = true;
-				poop.Enabled = true;
+				remove.Enabled = true;
+				edit.Enabled = true;
 			}
 			else
 			{
-				modify.Enabled = false;
-				poop.Enabled = false;
+				remove.Enabled = false;
+				edit.Enabled = false;
 			}
 		}
 		//将列表内容写入FileList.ini
@@ -1386,7 +1386,7 @@ namespace Manage
 		#endregion
 
 		#region  修改向导函数 
-		private void poop_Click(System.Object sender, System.EventArgs e)
+		private void edit_Click(System.Object sender, System.EventArgs e)
 		{
 			//载入修改界面
 			p6.BringToFront();
@@ -1406,7 +1406,7 @@ namespace Manage
 			Ico.Dispose();
 
 			//控件禁用
-			cap.Text = poop.Text;
+			cap.Text = edit.Text;
 			tip.Text = "重新设置您的标识属性";
 			helpcenter.Enabled = false;
 			ManageName.Enabled = false;
@@ -1592,7 +1592,7 @@ namespace Manage
 				Ico.Dispose();
 
 				//禁用
-				cap.Text = poop.Text;
+				cap.Text = edit.Text;
 				tip.Text = "重新设置您的标识属性";
 				helpcenter.Enabled = false;
 				ManageName.Enabled = false;

@@ -105,10 +105,10 @@ public class ManageTests
     {
         Ui.WriteList(List, "甲", "乙", "丙");
         var w = Open();
-        Assert.False(w.modify.Enabled || w.poop.Enabled);
+        Assert.False(w.remove.Enabled || w.edit.Enabled);
         Select(w, 1);
-        Assert.True(w.modify.Enabled && w.poop.Enabled);
-        w.modify.PerformClick();
+        Assert.True(w.remove.Enabled && w.edit.Enabled);
+        w.remove.PerformClick();
         Assert.Equal(new[] { "甲", "丙" }, Ui.ReadList(List).Select(e => e.Split('|')[0]));
         Assert.Equal(2, w.FileList.Items.Count);
         Ui.WriteList(List, "甲", "乙", "丙", "丁");
@@ -132,7 +132,7 @@ public class ManageTests
         w.Button1.PerformClick();
         Assert.True(Ui.Front(w.p2) && w.accept.Enabled);
         Assert.Equal("甲", Ui.ReadList(List)[0].Split('|')[0]);
-        w.poop.PerformClick();
+        w.edit.PerformClick();
         foreach (var field in new Control[] { w.funcit, w.pathit, w.nameit })
         {
             field.Text = " ";
