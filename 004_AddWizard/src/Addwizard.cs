@@ -2,7 +2,6 @@ using System;
 using System.ComponentModel;
 using System.Windows.Forms;
 using Microsoft.VisualBasic;
-using Microsoft.VisualBasic.CompilerServices;
 
 namespace AddWizard
 {
@@ -786,7 +785,6 @@ namespace AddWizard
         }
         private void NextBtn_Click(object sender, System.EventArgs e)
         {
-            bool n = true;
             if (String.Compare(this.NextBtn.Text, "完成") != 0) {
                 this.nowstep = (this.nowstep + 1);
                 switch (this.nowstep) {
@@ -840,16 +838,16 @@ namespace AddWizard
                         this.GroupBox1.Text = this.NameIt.Text.Trim();
                         this.repath.Text = this.path.Text;
                         this.reargs.Text = this.args.Text;
-                        if ((this.c1.Checked == n)) {
+                        if (this.c1.Checked) {
                             this.refunc.Text = "最大化";
                         }
-                        if ((this.c2.Checked == n)) {
+                        if (this.c2.Checked) {
                             this.refunc.Text = "最小化";
                         }
-                        if ((this.c3.Checked == n)) {
+                        if (this.c3.Checked) {
                             this.refunc.Text = "正常";
                         }
-                        if ((this.c4.Checked == n)) {
+                        if (this.c4.Checked) {
                             this.refunc.Text = "隐藏";
                         }
                         if (String.Compare(this.args.Text.Trim(), "") == 0) {
@@ -930,10 +928,8 @@ namespace AddWizard
                     try {
                         this.path.Text = namepath;
                     }
-                    catch (System.Exception ex) {
-                        ProjectData.SetProjectError(ex);
+                    catch (System.Exception) {
                         System.Windows.Forms.MessageBox.Show(string.Format("您选择的文件名称是无效的", namepath), "错误", MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Warning);
-                        ProjectData.ClearProjectError();
                     }
                 }
             }
@@ -998,10 +994,8 @@ namespace AddWizard
         }
         private bool ReadList(bool ClearALL, string PathList)
         {
-            const bool True = true;
-
             try {
-                if (ClearALL == True) {
+                if (ClearALL) {
                     this.FileList.Items.Clear();
                 }
                 string Cmax;
@@ -1011,14 +1005,14 @@ namespace AddWizard
                 string key = "KeyCount";
                 //还没有列表时按空列表（-1）读
                 string defaultValue = "-1";
-                string file = PathList + "";
+                string file = PathList;
                 GetPrivateProfileString(ref section, ref key, ref defaultValue, ref Cmax, 100, ref file);
                 //取得读取子KEY的列表数目
 
-                int i, counti;
-                for (counti = 0, i = Convert.ToInt32(Cmax.Trim()); counti <= i; counti++) {
+                int last, counti;
+                for (counti = 0, last = Convert.ToInt32(Cmax.Trim()); counti <= last; counti++) {
 
-                    var loop1 = new System.Windows.Forms.ListViewItem();
+                    var item = new System.Windows.Forms.ListViewItem();
                     var Name = new string(' ', 100);
                     var Path = new string(' ', 1024);
                     var Args = new string(' ', 1024);
@@ -1027,36 +1021,34 @@ namespace AddWizard
                     section = "KeyTree";
                     key = "Key" + counti;
                     defaultValue = "";
-                    file = PathList + "";
+                    file = PathList;
                     GetPrivateProfileString(ref section, ref key, ref defaultValue, ref SubKey, 100, ref file);
                     key = "Name";
                     defaultValue = "";
-                    file = PathList + "";
+                    file = PathList;
                     GetPrivateProfileString(ref SubKey, ref key, ref defaultValue, ref Name, 100, ref file);
                     key = "Path";
                     defaultValue = "";
-                    file = PathList + "";
+                    file = PathList;
                     GetPrivateProfileString(ref SubKey, ref key, ref defaultValue, ref Path, 1024, ref file);
                     key = "Args";
                     defaultValue = "";
-                    file = PathList + "";
+                    file = PathList;
                     GetPrivateProfileString(ref SubKey, ref key, ref defaultValue, ref Args, 1024, ref file);
                     key = "WindowState";
                     defaultValue = "";
-                    file = PathList + "";
+                    file = PathList;
                     GetPrivateProfileString(ref SubKey, ref key, ref defaultValue, ref WindowState, 100, ref file);
-                    loop1.Text = Name.Trim();
-                    loop1.SubItems.Add(Path.Trim());
-                    loop1.SubItems.Add(Args.Trim());
-                    loop1.SubItems.Add(WindowState.Trim());
-                    this.FileList.Items.Add(loop1);
+                    item.Text = Name.Trim();
+                    item.SubItems.Add(Path.Trim());
+                    item.SubItems.Add(Args.Trim());
+                    item.SubItems.Add(WindowState.Trim());
+                    this.FileList.Items.Add(item);
                 }
                 return true;
             }
-            catch (System.Exception exc) {
-                ProjectData.SetProjectError(exc);
+            catch (System.Exception) {
                 System.Windows.Forms.MessageBox.Show("SmartRun在试图打开应用程序列表时出现了错误，您的列表文件可能已经被损坏。如果您有备份，请使用导入、导出向导恢复您的程序列表。", "错误", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error);
-                ProjectData.ClearProjectError();
                 return false;
             }
         }
@@ -1076,50 +1068,48 @@ namespace AddWizard
                 string section = "KeyTree";
                 string key = "KeyCount";
                 string value = Convert.ToString(this.FileList.Items.Count - 1);
-                string file = WriteTo + "";
+                string file = WriteTo;
                 WritePrivateProfileString(ref section, ref key, ref value, ref file);
                 //写入子KEY的数量
-                int i, counti;
-                for (counti = 0, i = (this.FileList.Items.Count - 1); counti <= i; counti++) {
+                int last, counti;
+                for (counti = 0, last = (this.FileList.Items.Count - 1); counti <= last; counti++) {
                     System.Windows.Forms.ListViewItem entry = this.FileList.Items[counti];
                     string text = entry.Text;
 
                     section = "KeyTree";
                     key = "Key" + Convert.ToString(counti);
                     value = text;
-                    file = WriteTo + "";
+                    file = WriteTo;
                     WritePrivateProfileString(ref section, ref key, ref value, ref file);
 
                     section = text;
                     key = "Name";
                     value = text;
-                    file = WriteTo + "";
+                    file = WriteTo;
                     WritePrivateProfileString(ref section, ref key, ref value, ref file);
 
                     section = text;
                     key = "Path";
                     value = entry.SubItems[1].Text;
-                    file = WriteTo + "";
+                    file = WriteTo;
                     WritePrivateProfileString(ref section, ref key, ref value, ref file);
 
                     section = text;
                     key = "Args";
                     value = entry.SubItems[2].Text;
-                    file = WriteTo + "";
+                    file = WriteTo;
                     WritePrivateProfileString(ref section, ref key, ref value, ref file);
 
                     section = text;
                     key = "WindowState";
                     value = entry.SubItems[3].Text;
-                    file = WriteTo + "";
+                    file = WriteTo;
                     WritePrivateProfileString(ref section, ref key, ref value, ref file);
                 }
 
             }
-            catch (System.Exception exc) {
-                ProjectData.SetProjectError(exc);
+            catch (System.Exception) {
                 System.Windows.Forms.MessageBox.Show("SmartRun在试图写入应用程序列表时出现了错误。请确定您有读写文件的权利，并保证目标磁盘上有足够的剩余空间。", "错误", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error);
-                ProjectData.ClearProjectError();
             }
         }
     }
