@@ -5,15 +5,15 @@ Public Class AboutFrm
 
 #Region " Windows 窗体设计器生成的代码 "
 
-    Dim smartadd, software, microsofts, winds, curf As Microsoft.Win32.RegistryKey
+    Dim localmachine, software, microsofts, winds, curf As Microsoft.Win32.RegistryKey
 
-    '修改的登记项属smartadd /software/microsoft/window NT/version
+    '修改的登记项属localmachine /software/microsoft/window NT/version
 
     Public Sub New()
         MyBase.New()
         ' Opens HKLM\SOFTWARE\Microsoft\Windows NT\CurrentVersion read-only, one level at a time.
-        Me.smartadd = Microsoft.Win32.Registry.LocalMachine
-        Me.software = smartadd.OpenSubKey("SOFTWARE", False)
+        Me.localmachine = Microsoft.Win32.Registry.LocalMachine
+        Me.software = localmachine.OpenSubKey("SOFTWARE", False)
         Me.microsofts = software.OpenSubKey("Microsoft", False)
         Me.winds = microsofts.OpenSubKey("Windows NT", False)
         Me.curf = winds.OpenSubKey("CurrentVersion", False)

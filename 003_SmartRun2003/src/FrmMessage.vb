@@ -7,8 +7,8 @@ Public Class FrmMessage
 
 #Region " Windows 窗体设计器生成的代码 "
 
-    Public Declare Function PlaySound Lib "winmm.dll" Alias "PlaySoundA" (ByVal ByVallpszName As String, _
-        ByVal ByValhModule As Integer, ByVal ByValdwFlags As Integer) As Integer
+    Public Declare Function PlaySound Lib "winmm.dll" Alias "PlaySoundA" (ByVal lpszName As String, _
+        ByVal hModule As Integer, ByVal dwFlags As Integer) As Integer
 
     Private Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
 
@@ -48,16 +48,16 @@ Public Class FrmMessage
 
 
     Private Sub FrmMessage_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim ifshow As String = New String(" ", 100)
         Dim ifwave As String = New String(" ", 100)
-        Dim shsingle As String = New String(" ", 100)
         Dim iftran As String = New String(" ", 100)
         Dim iftranstring As String = New String(" ", 100)
         Dim sysFile As String
         sysFile = Application.StartupPath & "\Settings\Settings.set"
         ' The API writes the value and a null over the start of the 100-space buffer, so Trim
         ' keeps the null and the checks below include Chr(0).
-        GetPrivateProfileString("SmartRun 2003", "ShowTask", "", ifwave, 100, sysFile & Chr(0))
-        GetPrivateProfileString("SmartRun 2003", "PlayWave", "", shsingle, 100, sysFile & Chr(0))
+        GetPrivateProfileString("SmartRun 2003", "ShowTask", "", ifshow, 100, sysFile & Chr(0))
+        GetPrivateProfileString("SmartRun 2003", "PlayWave", "", ifwave, 100, sysFile & Chr(0))
         GetPrivateProfileString("SmartRun 2003", "TransparentInTask", "", iftran, 100, sysFile & Chr(0))
         GetPrivateProfileString("SmartRun 2003", "Opacity", "", iftranstring, 100, sysFile & Chr(0))
         If iftran.Trim = "1" + Chr(0) Then
@@ -72,7 +72,7 @@ Public Class FrmMessage
         FileOpen(1, Application.StartupPath & "\Settings\MessageSet.set", OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
         Write(1, CDbl(FormCount) + 1)
         FileClose(1)
-        If CDbl(FormCount) = -1 Or ifwave.Trim = "0" & Chr(0) Then Me.Close()
+        If CDbl(FormCount) = -1 Or ifshow.Trim = "0" & Chr(0) Then Me.Close()
         Me.Left = System.Windows.Forms.Screen.PrimaryScreen.WorkingArea.Right - Me.Width
         ' Top is the slot's bottom edge, since the window grows upward from it, and it uses the
         ' designed Height before that is zeroed: slot 2 of a 122-pixel form starts 244 pixels up.
@@ -84,7 +84,7 @@ Public Class FrmMessage
                 ' Each slot shortens the stay by 1000 ms: 5000 at slot 2 becomes 3000. A result
                 ' below 1 makes the timer throw, and the Catch closes the notice.
                 .Interval = CInt(.Interval - (CDbl(FormCount) * 1000))
-                If shsingle.Trim = "1" + Chr(0) Then
+                If ifwave.Trim = "1" + Chr(0) Then
                     Dim t As New System.Threading.Thread(AddressOf Me.PlayBallon)
                     t.Start()
                 End If
