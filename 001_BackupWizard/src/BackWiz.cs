@@ -1711,7 +1711,8 @@ namespace BackupWizard
                 str3 = "";
                 file = PathList + '\0';
                 GetPrivateProfileString(ref str2, ref str1, ref str3, ref KeyCount, 100, ref file);
-                for (i = 0; i <= Conversions.ToInteger(KeyCount.Trim()); i++)
+                int last = Conversions.ToInteger(KeyCount.Trim());
+                for (i = 0; i <= last; i++)
                 {
                     ListViewItem Item;
                     string Section;
